@@ -15,6 +15,7 @@ Partial Public Class clsDraggableDataGridView
 		AddHandler mDataGridView.MouseDown, New System.Windows.Forms.MouseEventHandler(AddressOf Me.On_MouseDown)
 		AddHandler mDataGridView.DragOver, New System.Windows.Forms.DragEventHandler(AddressOf Me.On_DragOver)
 		AddHandler mDataGridView.DragDrop, New System.Windows.Forms.DragEventHandler(AddressOf Me.On_DragDrop)
+		AddHandler mDataGridView.CellPainting, New System.Windows.Forms.DataGridViewCellPaintingEventHandler(AddressOf Me.On_CellPainting)
 	End Sub
 
 	''' <summary>
@@ -25,6 +26,17 @@ Partial Public Class clsDraggableDataGridView
 	Private mRowIndexTo As Integer = 0
 	Private mRowIndexCurrent As Integer
 	Private mDataGridView As System.Windows.Forms.DataGridView
+
+	' マウスを押した行と、ドラッグ開始を判定する枠を保持する
+	Private Sub On_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+		mRowIndexFrom = mDataGridView.HitTest(e.X, e.Y).RowIndex
+		If mRowIndexFrom >= 0 Then
+			Dim dragSize As Size = SystemInformation.DragSize
+			mDragBoxFromMouseDown = New Rectangle(New Point(e.X - dragSize.Width \ 2, e.Y - dragSize.Height \ 2), dragSize)
+		Else
+			mDragBoxFromMouseDown = Rectangle.Empty
+		End If
+	End Sub
 
 	Private Sub On_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 		If (e.Button And MouseButtons.Left) = MouseButtons.Left Then

@@ -3,7 +3,7 @@
 ''' </summary>
 Public MustInherit Class clsMementProxy
     Inherits clsMement
-    Public IsConfigured As Boolean 'shortcutスクリプトが存在する場合 true
+    Public Property IsConfigured As Boolean 'shortcutスクリプトが存在する場合 true
     Public MustOverride Function GetInnerContent(ByVal key As String) As Object
     Public Sub New()
         Me.IsConfigured = False

@@ -1199,7 +1199,7 @@ Public Class clsSerializer
                     Dim menuProxy As clsMenuProxy = CType(GetMement(key), clsMenuProxy)
 
                     ret = menuProxy
-                Case modUtilForForm.NotifyCmd.SET_CONFIGURED
+                Case modUtilForForm.NotifyCmd.SET_CONFIGURED, modUtilForForm.NotifyCmd.CHECK_CONFIGURED
                     name = CStr(args(1))
                     key = CStr(args(2))
 

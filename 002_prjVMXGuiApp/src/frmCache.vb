@@ -94,7 +94,7 @@ Public Class frmCache
     '#############################################################################################################
     '# IKey Methods
     '#############################################################################################################
-    Public Property TreeKey() As String Implements IKey.TreeKey
+    Public Property TreeKey() As String Implements IForm.TreeKey
         Get
             TreeKey = Join(mLastKeys, "\")
         End Get
@@ -104,7 +104,7 @@ Public Class frmCache
         End Set
     End Property
 
-    Public Property TreeName() As String Implements IKey.TreeName
+    Public Property TreeName() As String Implements IForm.TreeName
         Get
             TreeName = Join(mLastNames, "\")
         End Get

@@ -95,7 +95,7 @@ Public Class frmExport
     End Sub
 
     '選択ノードキー
-    Public Property TreeKey() As String Implements IOriginator.TreeKey
+    Public Property TreeKey() As String Implements IForm.TreeKey
         Get
             TreeKey = Join(mLastKeys, "\")
         End Get
@@ -104,7 +104,7 @@ Public Class frmExport
         End Set
     End Property
     '選択ノード名称
-    Public Property TreeName() As String Implements IOriginator.TreeName
+    Public Property TreeName() As String Implements IForm.TreeName
         Get
             TreeName = Join(mLastNames, "\")
         End Get

@@ -225,7 +225,7 @@ Public Class frmImport
         observable.Detach(observer)
     End Sub
 
-    Public Property TreeKey() As String Implements IOriginator.TreeKey
+    Public Property TreeKey() As String Implements IForm.TreeKey
         Get
             ' Split and Join use the same separator, so a key set through this property
             ' round-trips unchanged.
@@ -236,7 +236,7 @@ Public Class frmImport
         End Set
     End Property
 
-    Public Property TreeName() As String Implements IOriginator.TreeName
+    Public Property TreeName() As String Implements IForm.TreeName
         Get
             Return Join(mLastNames, "\")
         End Get

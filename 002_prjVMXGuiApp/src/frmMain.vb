@@ -33,6 +33,19 @@ Public Class frmMain
     Private mDefaultRightPainSize As Size
 
     Private mIsActive As Boolean
+
+    Public Sub New(ByVal vmsObj As Object, ByVal rootPath As String, ByVal iconListFilePath As String)
+        InitializeComponent()
+        mVmsObj = vmsObj
+        mRootPath = rootPath
+        mIconListFilePath = iconListFilePath
+        ProjectRoot = rootPath
+        mDefaultRightPainSize = Me.topPanel.Size
+        IsActive = True
+        clsVdmNodeIfo.VMSObj = vmsObj
+        clsInternalProjectColumnInformation.VMSObj = vmsObj
+    End Sub
+
     Public Property IsActive() As Boolean Implements IObserver.IsActive
         Get
             Return mIsActive

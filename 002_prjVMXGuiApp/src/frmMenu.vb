@@ -30,7 +30,7 @@ Public Class frmMenu
     Private Const NAME_LABEL_INDEX As Integer = 0
     Private Const ID_LABEL_INDEX As Integer = 1
 
-    Public Property IsActive() As Boolean
+    Public Property IsActive() As Boolean Implements IObserver.IsActive
         Get
             Return mIsActive
         End Get

@@ -68,7 +68,7 @@ Public Class frmMenuDetail
         AddHandler btnCancel.Click, AddressOf Me.cancelButton_Click
     End Sub
 
-    Public Property IsActive() As Boolean Implements IObservable.IsActive
+    Public Property IsActive() As Boolean Implements IObserver.IsActive
         Get
             Return mActive
         End Get
@@ -96,7 +96,7 @@ Public Class frmMenuDetail
         mObservable.Detach(observer)
     End Sub
 
-    Public Property TreeKey As String Implements IMementable.TreeKey
+    Public Property TreeKey As String Implements IForm.TreeKey
         Get
             Return Join(mLastKeys, "\")
         End Get
@@ -105,7 +105,7 @@ Public Class frmMenuDetail
         End Set
     End Property
 
-    Public Property TreeName As String Implements IMementable.TreeName
+    Public Property TreeName As String Implements IForm.TreeName
         Get
             Return Join(mLastNames, "\")
         End Get

@@ -30,7 +30,7 @@ Public Class frmMenuGroup
 
 
     Property IsActive() As Boolean _
-    Implements IObserver.IsActive, IForm.IsActive
+    Implements IObserver.IsActive
         Get
             Return mIsActive
         End Get
@@ -430,7 +430,7 @@ Public Class frmMenuGroup
         End If
 
     End Sub
-    Property TreeKey() As String Implements IOriginator.TreeKey, IForm.TreeKey
+    Property TreeKey() As String Implements IForm.TreeKey
         Get
             Dim key As String
             ' Keys are kept as split segments and joined back with "\", so "a\b" is stored as
@@ -445,7 +445,7 @@ Public Class frmMenuGroup
 
         End Set
     End Property
-    Property TreeName() As String Implements IOriginator.TreeName, IForm.TreeName
+    Property TreeName() As String Implements IForm.TreeName
         Get
             Dim names As String
             names = Join(mLastNames, "\")

@@ -264,7 +264,7 @@ Partial Public Class frmParam
         modUtilForForm.attachError(errProvider, txtMax)
         modUtilForForm.attachError(errProvider, txtMin)
     End Sub
-    Public Property TreeKey() As String
+    Public Property TreeKey() As String Implements IForm.TreeKey
         Get
             ' Segments are joined with a backslash, so "a", "b", "c" becomes "a\b\c".
             Return Join(mLastKeys, "\")
@@ -275,7 +275,7 @@ Partial Public Class frmParam
             mLastKeys = Split(Value, "\")
         End Set
     End Property
-    Public Property TreeName() As String
+    Public Property TreeName() As String Implements IForm.TreeName
         Get
             Return Join(mLastNames, "\")
         End Get

@@ -66,7 +66,7 @@ Partial Public Class frmParam
     Friend WithEvents Label24 As System.Windows.Forms.Label
     Friend WithEvents txtSelectFilePattern As System.Windows.Forms.TextBox
     Friend WithEvents Label25 As System.Windows.Forms.Label
-    Friend WithEvents warnProvider As VMX.Form.clsWarnProvider
+    Friend WithEvents warnProvider As prjVMXGuiApp.clsWarnProvider
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents rdoShowHelpInline As System.Windows.Forms.RadioButton
     Friend WithEvents rdoShowHelpPopup As System.Windows.Forms.RadioButton

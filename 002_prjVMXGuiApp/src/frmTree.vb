@@ -18,7 +18,7 @@ Public Class frmTree
     Public controllist() As Control
 
     Private mIsActive As Boolean
-    Public Property IsActive() As Boolean
+    Public Property IsActive() As Boolean Implements IObserver.IsActive
         Get
             Return mIsActive
         End Get

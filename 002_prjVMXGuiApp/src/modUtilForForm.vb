@@ -733,6 +733,63 @@ FINISH:
         UNINSTALL_CACHE = 415
         UNINSTALL_MENU = 451
         QUIT = 500
+        ' Names under which senders and handlers meet the commands above
+        OPEN_RESULT_CONF_FORM = 5
+        DISP_RESULT = 5
+        OPEN_IMPORT_PANE = 6
+        OPEN_IMPORT_CONF_FORM = 6
+        DISP_IMPORT = 6
+        OPEN_EXPORT_PANE = 7
+        OPEN_EXPORT_CONF_FORM = 7
+        DISP_EXPORT = 7
+        OPEN_PARAM_PANE = 8
+        OPEN_PARAM_CONF_FORM = 8
+        DISP_PARAM = 8
+        OPEN_CACHE_PANE = 9
+        OPEN_CACHE_CONF_FORM = 9
+        DISP_CACHE = 9
+        RESTORE_COMMAND_FORM = 11
+        RESTORE_MENU_FORM = 12
+        REGIST_MENUGROUP_NODE = 101
+        REGIST_MENU_NODE = 151
+        CHANGE_TITLE = 301
+        REQUEST_PARAM_ENTRY = 301
+        GROUP_MENU_GET_MENU_LIST = 351
+        MENU_GET_INFORMATION = 352
+        SET_MARK_MENUGROUP_FORM = 371
+        RELEASE_MARK_MENUGROUP_FORM = 372
+        CHANGE_ICON_NAME = 381
+        REMOVE_RESULT = 411
+        REMOVE_IMPORT = 412
+        REMOVE_EXPORT = 413
+        REMOVE_PARAM = 414
+        REMOVE_CACHE = 415
+        APP_EXIT = 500
+        ' Handled, and sent by nobody
+        OPEN_DIALOG = 601
+        SET_ARG = 602
+        SET_MENU = 603
+        LOAD_MENU = 604
+        SET_MENU_ICON = 605
+        CHANGE_MENU_NAME = 606
+        REGIST_MENUGROUP = 607
+        REGIST_RELATION_ALL = 608
+        REGIST_MENU = 609
+        REGIST_RELATION_MENUGROUP = 610
+        REGIST_RELATION_ICON = 611
+        SELECT_CURRENT_MENUGROUP_NODE = 612
+        REGIST_ICON = 613
+        REGIST_SINGLEICON = 614
+        REGIST_RESULT_ICON = 615
+        REGIST_RELATION_SINGLEICON = 616
+        REGIST_RELATION_VARIABLE = 617
+        REGIST_VARIABLE = 618
+        REGIST_DETAIL_NODE = 619
+        REGIST_RESULT_NODE = 620
+        REGIST_IMPORT_NODE = 621
+        REGIST_EXPORT_NODE = 622
+        REGIST_PARAM_NODE = 623
+        REGIST_CACHE_NODE = 624
     End Enum
 
     Public Enum CmdType As Integer
