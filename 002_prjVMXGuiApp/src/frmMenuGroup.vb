@@ -318,13 +318,11 @@ Public Class frmMenuGroup
         Dim key As String
         Dim ret As Object = Nothing
 
-        ' Notify mode stays off while the incoming command is applied. It is turned back on only
-        ' after a command has been handled.
-        Me.observable.isNotifyMode = False
-
         If IsActive = False Then
 
         Else
+            ' Notify mode stays off while the incoming command is applied.
+            Me.observable.isNotifyMode = False
             ' cmdCode is a string, and Select Case compares it with numeric codes, so args(0) must
             ' convert to a number.
             cmdCode = CStr(args(0))

@@ -103,7 +103,7 @@ Partial Public Class frmParam
                     e.Cancel = True
                 End If
             Else
-                errProvider.SetError(Me.txtChoiceProjectPath, "")
+                errProvider.SetError(Me.txtChoiceServerFilePath, "")
             End If
         End If
     End Sub
