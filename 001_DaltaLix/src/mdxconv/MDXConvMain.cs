@@ -239,14 +239,6 @@ namespace mdxconv
                     is_header_file = true;
                 }
 
-                // With -s and type SQLDrillThrough the SQL file is run once here with the raw
-                // query, then again below after the cube result expands its parameters.
-                if (isSql == true && st == "SQLDrillThrough")
-                {
-                    MDXUtil.debug = debug;
-                    is_mdx_query = MDXUtil.SQLQuery1(dsn, ssql, head_writer);
-                }
-
                 // Any output name ending in dummy.json writes the fixed sample data and skips all
                 // queries; with -o "-" this writes to MDXOut as it stands.
                 if (so.EndsWith("dummy.json"))
