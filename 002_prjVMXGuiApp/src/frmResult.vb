@@ -28,6 +28,26 @@ Public Class frmResult
     ''' </summary>
     Public Delegate Sub UpdateGraphSizeDelegate(ByVal GV2 As clsGV2Runner)
 
+    Public Sub New()
+        InitializeComponent()
+        ReDim controllist(Me.Controls("TopPanel").Controls.Count - 1)
+        Me.Controls("TopPanel").Controls.CopyTo(controllist, 0)
+
+        mObservable = New clsObservable(Me)
+        mObservable.isNotifyMode = True
+        mPagerItemDefault = ""
+
+        initGraphTypeComboBox()
+        initTableColumnsGrid()
+        initGraphSizeGrid()
+        mDraggableTableCollist = New clsDraggableDataGridView(Me.grdTableColumns)
+
+        AddHandler rdoHelpDisable.CheckedChanged, AddressOf toggleHelpStatusChanged
+        AddHandler rdoUseSameHelp.CheckedChanged, AddressOf toggleHelpStatusChanged
+        AddHandler rdoUseIndivisualHelp.CheckedChanged, AddressOf toggleHelpStatusChanged
+        AddHandler chkFromPath.CheckedChanged, AddressOf chkFromPath_CheckedChanged
+    End Sub
+
     Private Sub initGraphTypeComboBox()
 
         ' Clear the data source first, so that the new list replaces the old binding.
