@@ -9,14 +9,16 @@ REPO=$PWD
 RUN=$REPO/run/vmx
 INSTALL=$RUN/install
 gcc -shared -fPIC -o stubs/kernel32/libkernel32.so stubs/kernel32/kernel32.c
-dotnet build stubs/vmxhost/vmxhost.vbproj -v q -nologo >/dev/null
-mkdir -p "$INSTALL/Cmd/dataViewer" "$RUN/temp/core" "$RUN/vapdata"
+dotnet build stubs/vmxhost/vmxhost.vbproj -v q -nologo -clp:ErrorsOnly\;NoSummary
+mkdir -p "$INSTALL/Cmd/dataViewer" "$RUN/temp/core" "$RUN/vapdata" "$RUN/tmp"
+# Temp files of the plug-in and of the host stand-in stay in the run folder too.
+export TMPDIR=$RUN/tmp
 # Stand-in install folder: initApp only takes a ROOTDIR holding Cmd/ExprParser.dll.
 echo "placeholder: initApp checks that this file exists" > "$INSTALL/Cmd/ExprParser.dll"
 for p in VMXGUIConfig:. gv2:Cmd/dataViewer; do
   name=${p%%:*}; dest=$INSTALL/${p#*:}
   if [ -f "stubs/$name/$name.vbproj" ]; then
-    dotnet build "stubs/$name/$name.vbproj" -v q -nologo >/dev/null
+    dotnet build "stubs/$name/$name.vbproj" -v q -nologo -clp:ErrorsOnly\;NoSummary
     cp -r "stubs/$name/bin/Debug/net48/." "$dest/"
   fi
 done
