@@ -121,12 +121,14 @@ Module modUtilForForm
 
     ''' <summary>
     ''' Example: {"a", "C:\Program Files\x"} gives a "C:\Program Files\x". Only arguments that
-    ''' contain a space are quoted.
+    ''' contain a space are quoted. Where "\" is not the path separator (Mono on Linux, which also
+    ''' drops an unquoted "\" from the command line), each "\" becomes the separator.
     ''' </summary>
     Public Function buildArgs(ByVal args As ArrayList) As String
         Dim buf As String = ""
         Dim i As Integer
         For i = 0 To args.Count - 1
+            If System.IO.Path.DirectorySeparatorChar <> "\"c Then args(i) = CStr(args(i)).Replace("\", System.IO.Path.DirectorySeparatorChar)
             If i > 0 Then buf += " " 'パスの区切りで半角スペースを入れる
             If args(i).IndexOf(" ") >= 0 Then
                 'パスに半角スペースが含まれるときは"を付加する
