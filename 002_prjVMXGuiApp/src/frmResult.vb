@@ -676,7 +676,7 @@ Public Class frmResult
         Else
             Me.rdoUseIndivisualHelp.Checked = True
             Me.txtTableHelp.Text = table.HelpText
-            Select Case result.HelpDisplay
+            Select Case table.HelpDisplay
                 Case "inline" : Me.rdoShowTableHelpInline.Checked = True
                 Case Else : Me.rdoShowTableHelpPopup.Checked = True
             End Select
