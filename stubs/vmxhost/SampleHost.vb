@@ -23,7 +23,7 @@ Public Class SampleHost
     ''' <summary>Sales -> Sort -> Summary. Sort has the parameters that SelectionCandidateData lists for sort.</summary>
     Public Shared ReadOnly Icons() As Icon = {
         New Icon(1, "Sales", "readTable", "", "sales", "data_file=sales.csv"),
-        New Icon(2, "Sort", "sort", "sales", "sorted", "order=desc|key=amount"),
+        New Icon(2, "Sort", "sort", "sales", "sorted", "order=desc|column=amount"),
         New Icon(3, "Summary", "aggregate", "sorted", "summary", "group=region")}
 
     ''' <summary>Columns of each var, "name,type" with type 1 string, 2 integer, 3 real.</summary>
