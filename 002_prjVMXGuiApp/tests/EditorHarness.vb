@@ -1,0 +1,85 @@
+Imports System.IO
+Imports System.Reflection
+Imports prjVMXGuiApp
+
+''' <summary>
+''' Opens the editor the way clsStart does, on a fresh copy of the host stand-in's sample flow
+''' (Sales(1) -> Sort(2) -> Summary(3)), and answers the dialogs it opens.
+''' </summary>
+Public Class EditorHarness
+    Implements IDisposable
+
+    Public ReadOnly Root As String
+    Public ReadOnly Host As vmxhost.SampleHost
+    Public ReadOnly Main As frmMain
+    Public ReadOnly Output As New StringWriter
+
+    Public Sub New(Optional ByVal root As String = Nothing)
+        Me.Root = If(root, Path.Combine(Path.GetTempPath(), "vmxedit-" & Guid.NewGuid().ToString("N")))
+        Console.SetOut(Output)
+        Host = New vmxhost.SampleHost(Me.Root)
+        Main = New frmMain(Host, Me.Root, Host.LayOut())
+        Main.Show()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A private field of frmMain: a pane, the serializer or the current pane.</summary>
+    Public Function Field(ByVal name As String) As Object
+        Return GetType(frmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)
+    End Function
+
+    Public ReadOnly Property Current() As Form
+        Get
+            Return CType(Field("mCurrentForm"), Form)
+        End Get
+    End Property
+
+    ''' <summary>Sends a notice from a pane's (or the serializer's) own observable.</summary>
+    Public Shared Function Send(ByVal sender As Object, ByVal ParamArray args() As Object) As Object()
+        Dim f As FieldInfo = sender.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).First(Function(x) x.FieldType Is GetType(clsObservable))
+        Dim result() As Object = CType(f.GetValue(sender), clsObservable).Notify(args)
+        Application.DoEvents()
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Runs action; the next modal dialog it opens is handed to answer, which must close it. The
+    ''' dialog's texts are returned, the caption and message of a message box among them.
+    ''' </summary>
+    Public Shared Function OnDialog(ByVal action As Action, ByVal answer As Action(Of Form)) As String
+        Dim seen As String = Nothing
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Modal AndAlso f.Visible AndAlso seen Is Nothing Then
+                                       ' Mono's message box draws its message itself, so its text is read from the form's own fields.
+                                       seen = f.Text & "|" & String.Join("|", AllControls(f).Select(Function(c) c.Text).Concat(
+                                           f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f)))))
+                                       t.Stop()
+                                       answer(f)
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        action()
+        t.Stop()
+        Return seen
+    End Function
+
+    ''' <summary>Clicks the dialog's button with that text (Yes, No, Cancel, OK, ...).</summary>
+    Public Shared Function Click(ByVal text As String) As Action(Of Form)
+        Return Sub(f) AllControls(f).OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
+    End Function
+
+    Public Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    ''' <summary>Closes the editor answering No to the save question.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Main.Visible Then OnDialog(AddressOf Main.Close, Click("No"))
+        Main.Dispose()
+        Console.SetOut(New StreamWriter(Console.OpenStandardOutput()) With {.AutoFlush = True})
+    End Sub
+End Class
