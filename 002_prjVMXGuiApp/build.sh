@@ -7,5 +7,5 @@ REPO=$PWD
 RUN=$REPO/run/test
 source 002_prjVMXGuiApp/env.sh
 cd 002_prjVMXGuiApp
-dotnet build tests/prjVMXGuiApp.Tests.vbproj -v q -nologo
+dotnet build tests/prjVMXGuiApp.Tests.vbproj -v q -nologo -clp:ErrorsOnly\;NoSummary
 xvfb-run -a mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/prjVMXGuiApp.Tests.dll -noshadow

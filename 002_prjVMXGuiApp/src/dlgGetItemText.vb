@@ -21,6 +21,9 @@ Public Class dlgGetItemText
     End Property
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' Mono ends a modal dialog even when FormClosing cancels the close, so a refused name keeps
+        ' the dialog open here, with the reason beside the text box.
+        If Not ValidateText() Then Exit Sub
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

@@ -425,6 +425,8 @@ RET:
             ' The row must exist before the toggle calls below, because they find the row by its
             ' label text.
             AddVariableRow(item)
+            ' The tree gets the variable under this command, so it can be opened from there too.
+            observable.Notify(NotifyCmd.REGIST_VARIABLE, TreeName & "\" & item, TreeKey & "\" & item)
             configured = cmd.ContentTable.Item(item)
             If configured IsNot Nothing Then
                 If configured.IsValidConfigure Then

@@ -767,6 +767,13 @@ FINISH:
         REMOVE_PARAM = 414
         REMOVE_CACHE = 415
         APP_EXIT = 500
+        ' frmTree removes the named child node of the key under these names
+        REGIST_RESULT_NODE = 411
+        REGIST_IMPORT_NODE = 412
+        REGIST_EXPORT_NODE = 413
+        REGIST_PARAM_NODE = 414
+        REGIST_CACHE_NODE = 415
+        REGIST_DETAIL_NODE = 451
         ' Handled, and sent by nobody
         OPEN_DIALOG = 601
         SET_ARG = 602
@@ -786,12 +793,6 @@ FINISH:
         REGIST_RELATION_SINGLEICON = 616
         REGIST_RELATION_VARIABLE = 617
         REGIST_VARIABLE = 618
-        REGIST_DETAIL_NODE = 619
-        REGIST_RESULT_NODE = 620
-        REGIST_IMPORT_NODE = 621
-        REGIST_EXPORT_NODE = 622
-        REGIST_PARAM_NODE = 623
-        REGIST_CACHE_NODE = 624
     End Enum
 
     Public Enum CmdType As Integer

@@ -25,7 +25,7 @@ Public Class EditorHarness
 
     ''' <summary>A private field of frmMain: a pane, the serializer or the current pane.</summary>
     Public Function Field(ByVal name As String) As Object
-        Return GetType(frmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)
+        Return Member(Main, name)
     End Function
 
     Public ReadOnly Property Current() As Form
@@ -33,6 +33,25 @@ Public Class EditorHarness
             Return CType(Field("mCurrentForm"), Form)
         End Get
     End Property
+
+    ''' <summary>A private member of a pane: a field's value, or a handler called with args.</summary>
+    Public Shared Function Member(ByVal obj As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim f As FieldInfo = obj.GetType().GetField(name, flags)
+        If f IsNot Nothing Then Return f.GetValue(obj)
+        Dim result As Object = obj.GetType().GetMethod(name, flags).Invoke(obj, args)
+        Application.DoEvents()
+        Return result
+    End Function
+
+    ''' <summary>Clicks, or double-clicks, the label with this text in a pane's table, as a user does.</summary>
+    Public Shared Function Row(ByVal pane As Object, ByVal text As String, Optional ByVal twice As Boolean = False) As Control
+        Dim table As Control = CType(Member(pane, "mPanel"), Control)
+        Dim lb As Control = table.Controls.Cast(Of Control)().First(Function(c) TypeOf c Is Label AndAlso c.Text = text)
+        Member(lb, "OnClick", EventArgs.Empty)
+        If twice Then Member(lb, "OnDoubleClick", EventArgs.Empty)
+        Return lb
+    End Function
 
     ''' <summary>Sends a notice from a pane's (or the serializer's) own observable.</summary>
     Public Shared Function Send(ByVal sender As Object, ByVal ParamArray args() As Object) As Object()
@@ -43,23 +62,19 @@ Public Class EditorHarness
     End Function
 
     ''' <summary>
-    ''' Runs action; the next modal dialog it opens is handed to answer, which must close it. The
-    ''' dialog's texts are returned, the caption and message of a message box among them.
+    ''' Runs action; each modal dialog it opens is handed to answer, once a tick until it closes. The
+    ''' first dialog's texts are returned, the caption and message of a message box among them.
     ''' </summary>
     Public Shared Function OnDialog(ByVal action As Action, ByVal answer As Action(Of Form)) As String
         Dim seen As String = Nothing
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Modal AndAlso f.Visible AndAlso seen Is Nothing Then
-                                       ' Mono's message box draws its message itself, so its text is read from the form's own fields.
-                                       seen = f.Text & "|" & String.Join("|", AllControls(f).Select(Function(c) c.Text).Concat(
+                               Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                               If f Is Nothing Then Return
+                               ' Mono's message box draws its message itself, so its text is read from the form's own fields.
+                               If seen Is Nothing Then seen = f.Text & "|" & String.Join("|", AllControls(f).Select(Function(c) c.Text).Concat(
                                            f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f)))))
-                                       t.Stop()
-                                       answer(f)
-                                       Exit For
-                                   End If
-                               Next
+                               answer(f)
                            End Sub
         t.Start()
         action()
@@ -69,7 +84,7 @@ Public Class EditorHarness
 
     ''' <summary>Clicks the dialog's button with that text (Yes, No, Cancel, OK, ...).</summary>
     Public Shared Function Click(ByVal text As String) As Action(Of Form)
-        Return Sub(f) AllControls(f).OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
+        Return Sub(f) AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = text)?.PerformClick()
     End Function
 
     Public Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)

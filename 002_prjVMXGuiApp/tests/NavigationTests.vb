@@ -1,10 +1,46 @@
 Imports prjVMXGuiApp
 
 ''' <summary>
-''' The paths a user takes through the panes, in the started editor: notices in, pane and
-''' serializer state out.
+''' The paths a user takes through the panes, in the started editor on the sample flow
+''' Sales(1) -> Sort(2) -> Summary(3): notices in, pane and serializer state out.
 ''' </summary>
 Public Class NavigationTests
+
+    ''' <summary>Adds a menu to the Summary group through the name dialog, accepting what it proposes.</summary>
+    Private Shared Function AddMenu(ByVal ed As EditorHarness, Optional ByVal names() As String = Nothing) As List(Of String)
+        Dim group As frmMenuGroup = ed.Field("mMenuGroupForm")
+        Dim errors As New List(Of String)
+        Dim pending As New Queue(Of String)(If(names, {}))
+        ' One name a tick: the dialog stays open while the name is refused, with the reason beside it.
+        EditorHarness.OnDialog(Sub() group.btnAddMenu.PerformClick(),
+                               Sub(f)
+                                   Dim dlg As dlgGetItemText = f
+                                   If names IsNot Nothing AndAlso pending.Count < names.Length Then errors.Add(dlg.errProvider.GetError(dlg.txtItemName))
+                                   If pending.Count > 0 Then dlg.ItemText = pending.Dequeue()
+                                   ' Leaving the text box for the OK button validates it, as a click does.
+                                   EditorHarness.Member(dlg, "txtItemName_Validated", dlg.txtItemName, EventArgs.Empty)
+                                   dlg.OK_Button.PerformClick()
+                               End Sub)
+        Return errors
+    End Function
+
+    Private Shared Function MenuNames(ByVal ed As EditorHarness) As IEnumerable(Of String)
+        Dim group As clsMenuGroupProxy = CType(ed.Field("mSerializer"), clsSerializer).GetMement("3")
+        Return group.MenuList.Cast(Of clsMenuProxy)().Select(Function(m) m.Name)
+    End Function
+
+    Private Shared Function TreeNode(ByVal ed As EditorHarness, ByVal text As String) As TreeNode
+        Dim tree As frmTree = ed.Field("mTreeView")
+        Return tree.TreeView1.Nodes.Find("3", False)(0).Nodes.Cast(Of TreeNode)().FirstOrDefault(Function(n) n.Text = text)
+    End Function
+
+    ''' <summary>Opens the Summary menu, then the Sort icon in it.</summary>
+    Private Shared Function OpenSortIcon(ByVal ed As EditorHarness) As frmIcon
+        AddMenu(ed)
+        EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
+        EditorHarness.Row(ed.Field("mMenuForm"), "Sort", True)
+        Return ed.Current
+    End Function
 
     <Fact>
     Public Sub ChoosingATerminalIconShowsItsGroupAndLightsItsRoute()
@@ -21,11 +57,87 @@ Public Class NavigationTests
     End Sub
 
     <Fact>
-    Public Sub QuitFromTheGroupPaneAsksToSave()
+    Public Sub AddingAMenuChecksItsNameAndShowsItInTableTreeAndSerializer()
         Using ed As New EditorHarness
-            Dim seen As String = EditorHarness.OnDialog(Sub() EditorHarness.Send(ed.Field("mMenuGroupForm"), NotifyCmd.QUIT), EditorHarness.Click("Cancel"))
-            Assert.Contains("設定内容を保存しますか?", seen)
-            Assert.True(ed.Main.Visible)
+            AddMenu(ed)
+            Dim errors As List(Of String) = AddMenu(ed, {"", "Summary", "Second"})
+            Assert.Equal("メニュー名を指定してください。", errors(0))
+            Assert.Contains("すでに使用されています", errors(1))
+            Assert.Equal({"Summary", "Second"}, MenuNames(ed))
+            Assert.NotNull(TreeNode(ed, "Second"))
+            Assert.NotNull(EditorHarness.Row(ed.Field("mMenuGroupForm"), "Second"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAMenuRemovesItFromTableTreeAndSerializer()
+        Using ed As New EditorHarness
+            Dim group As frmMenuGroup = ed.Field("mMenuGroupForm")
+            AddMenu(ed)
+            EditorHarness.Row(group, "Summary")
+            EditorHarness.OnDialog(Sub() group.btnDeleteMenu.PerformClick(), EditorHarness.Click("OK"))
+            Assert.Empty(MenuNames(ed))
+            Assert.Equal(-1, CType(EditorHarness.Member(group, "mPanel"), clsTableLayoutPanel).FindRowByLabelText(0, "Summary"))
+            Assert.Null(TreeNode(ed, "Summary"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAMenuAndItsDetailAndGoingBack()
+        Using ed As New EditorHarness
+            AddMenu(ed)
+            EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
+            Dim menu As frmMenu = ed.Current
+            Assert.Same(ed.Field("mMenuForm"), menu)
+            Assert.Equal({"Summary"}, menu.cmbMenuName.Items.Cast(Of String)())
+            For Each icon In {"Sales", "Sort", "Summary"}
+                Assert.NotNull(EditorHarness.Row(menu, icon))
+            Next
+            menu.btnDetail.PerformClick()
+            Dim detail As frmMenuDetail = ed.Current
+            Assert.Same(ed.Field("mMenuDetailForm"), detail)
+            detail.btnCancel.PerformClick()
+            Assert.Same(menu, ed.Current)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnIconsAliasMustNotBeTakenByAnother()
+        Using ed As New EditorHarness
+            Dim icon As frmIcon = OpenSortIcon(ed)
+            Dim validating = Function(text As String)
+                                 icon.txtIconID.Text = text
+                                 Dim e As New ComponentModel.CancelEventArgs
+                                 EditorHarness.Member(icon, "txtIconID_Validating", icon.txtIconID, e)
+                                 Return e.Cancel
+                             End Function
+            Assert.True(validating("Sales"))
+            Assert.True(validating(""))
+            Assert.False(validating("Sorted"))
+            EditorHarness.Send(icon, NotifyCmd.OPEN_MENU_GROUP_FORM, "Summary", "3", "")
+            Dim nodes As clsVdmNodeIfoCollection = ed.Field("mNodes")
+            Assert.Equal("Sorted", nodes.GetNodeByKey(2).AliasName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachCommandOfAnIconListsItsVariablesAndBlinksTheIcon()
+        Using ed As New EditorHarness
+            Dim icon As frmIcon = OpenSortIcon(ed)
+            Dim expected As New Dictionary(Of Button, String()) From {
+                {icon.btnResult, {"sorted"}}, {icon.btnImport, {"sales"}}, {icon.btnExport, {"sorted"}},
+                {icon.btnParam, {"order", "column"}}, {icon.btnCache, {"sorted"}}}
+            For Each pair In expected
+                ed.Output.GetStringBuilder().Clear()
+                EditorHarness.Send(ed.Field("mCommandForm"), NotifyCmd.OPEN_ICON_FORM, icon.TreeName, icon.TreeKey, "")
+                pair.Key.PerformClick()
+                Dim command As frmCommand = ed.Current
+                Assert.Same(ed.Field("mCommandForm"), command)
+                For Each v In pair.Value
+                    Assert.NotNull(EditorHarness.Row(command, v))
+                Next
+                Assert.Contains("startBlink(2)", ed.Output.ToString())
+            Next
         End Using
     End Sub
 End Class
