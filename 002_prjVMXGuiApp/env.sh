@@ -24,4 +24,6 @@ printf '<values>\n<value name="ROOTDIR"\ntype="string">%s</value>\n</values>\n' 
 export ProgramFiles=$RUN/ProgramFiles
 mkdir -p "$ProgramFiles/MivaRen/VAPWEBServer/pkg"
 printf '[DEFAULT]\nTEMP_CORE_PATH=%s\nVAPDATA_PATH=%s\n' "$RUN/temp/core" "$RUN/vapdata" > "$ProgramFiles/MivaRen/VAPWEBServer/pkg/vapws.ini"
+# The export dialog's package list (getPkgIDList) is the ini files under MivaRen/VAP/pkg.
+mkdir -p "$ProgramFiles/MivaRen/VAP/pkg" && cp "$ProgramFiles/MivaRen/VAPWEBServer/pkg/vapws.ini" "$ProgramFiles/MivaRen/VAP/pkg/"
 export MONO_IOMAP=all

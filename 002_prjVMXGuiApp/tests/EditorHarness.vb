@@ -17,6 +17,8 @@ Public Class EditorHarness
     Public Sub New(Optional ByVal root As String = Nothing)
         Me.Root = If(root, Path.Combine(Path.GetTempPath(), "vmxedit-" & Guid.NewGuid().ToString("N")))
         Console.SetOut(Output)
+        ' As clsStart.Main does: the install folder (the helper stand-ins) comes from the registry.
+        initApp()
         Host = New vmxhost.SampleHost(Me.Root)
         Main = New frmMain(Host, Me.Root, Host.LayOut())
         Main.Show()
@@ -52,9 +54,7 @@ Public Class EditorHarness
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
                                    If f.Modal AndAlso f.Visible AndAlso seen Is Nothing Then
-                                       ' Mono's message box draws its message itself, so its text is read from the form's own fields.
-                                       seen = f.Text & "|" & String.Join("|", AllControls(f).Select(Function(c) c.Text).Concat(
-                                           f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f)))))
+                                       seen = Texts(f)
                                        t.Stop()
                                        answer(f)
                                        Exit For
@@ -65,6 +65,36 @@ Public Class EditorHarness
         action()
         t.Stop()
         Return seen
+    End Function
+
+    ''' <summary>
+    ''' Runs action, answering the modal dialogs it opens one after another (one opened from another
+    ''' included) with the answers in turn; their texts are returned.
+    ''' </summary>
+    Public Shared Function OnDialogs(ByVal action As Action, ByVal ParamArray answers() As Action(Of Form)) As String
+        Dim seen As New List(Of Form)
+        Dim found As New List(Of String)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not seen.Contains(x))
+                               If f Is Nothing OrElse seen.Count >= answers.Length Then Return
+                               seen.Add(f)
+                               found.Add(Texts(f))
+                               ' Answered after this tick, so that a dialog the answer opens gets the next one.
+                               Dim answer As Action(Of Form) = answers(seen.Count - 1)
+                               f.BeginInvoke(Sub() answer(f))
+                           End Sub
+        t.Start()
+        action()
+        t.Stop()
+        Return String.Join("|", found)
+    End Function
+
+    ''' <summary>A dialog's caption and texts.</summary>
+    Public Shared Function Texts(ByVal f As Form) As String
+        ' Mono's message box draws its message itself, so its text is read from the form's own fields.
+        Return f.Text & "|" & String.Join("|", AllControls(f).Select(Function(c) c.Text).Concat(
+            f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f)))))
     End Function
 
     ''' <summary>Clicks the dialog's button with that text (Yes, No, Cancel, OK, ...).</summary>
