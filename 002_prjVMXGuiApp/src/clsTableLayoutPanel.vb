@@ -14,8 +14,9 @@ Public Class clsTableLayoutPanel
 	''' </summary>
 	Public Function FindRowByLabelText(ByVal column As Integer, ByVal text As String) As Integer
 		For Each ctrl As Control In Me.Controls
-			If TypeOf ctrl Is Label AndAlso ctrl.Text = text AndAlso GetPositionFromControl(ctrl).Column = column Then
-				Return GetPositionFromControl(ctrl).Row
+			' The cell a control was added to: it holds while the layout is suspended, too.
+			If TypeOf ctrl Is Label AndAlso ctrl.Text = text AndAlso GetCellPosition(ctrl).Column = column Then
+				Return GetCellPosition(ctrl).Row
 			End If
 		Next
 		Return -1
@@ -29,7 +30,7 @@ Public Class clsTableLayoutPanel
 		If row < 1 Then Return
 		Me.SuspendLayout()
 		For Each ctrl As Control In New ArrayList(Me.Controls)
-			Dim r As Integer = GetPositionFromControl(ctrl).Row
+			Dim r As Integer = GetCellPosition(ctrl).Row
 			If r = row Then
 				Me.Controls.Remove(ctrl)
 				ctrl.Dispose()
@@ -48,7 +49,7 @@ Public Class clsTableLayoutPanel
 	Public Sub ClearTableBody()
 		Me.SuspendLayout()
 		For Each ctrl As Control In New ArrayList(Me.Controls)
-			If GetPositionFromControl(ctrl).Row > 0 Then
+			If GetCellPosition(ctrl).Row > 0 Then
 				Me.Controls.Remove(ctrl)
 				ctrl.Dispose()
 			End If

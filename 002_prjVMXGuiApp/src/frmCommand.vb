@@ -444,6 +444,8 @@ RET:
                 End If
             End If
         Next
+        ' The tree selects this command again, not the last variable it registered.
+        observable.Notify(NotifyCmd.SELECT_CURRENT_MENUGROUP_NODE, TreeName, TreeKey)
     End Sub
 
 End Class

@@ -41,6 +41,9 @@ Public Class EditorHarness
         Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
         Dim f As FieldInfo = obj.GetType().GetField(name, flags)
         If f IsNot Nothing Then Return f.GetValue(obj)
+        ' A WithEvents control is a property.
+        Dim p As PropertyInfo = obj.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(obj)
         Dim result As Object = obj.GetType().GetMethod(name, flags).Invoke(obj, args)
         Application.DoEvents()
         Return result
@@ -124,6 +127,13 @@ Public Class EditorHarness
     ''' <summary>Closes the editor answering No to the save question.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         If Main.Visible Then OnDialog(AddressOf Main.Close, Click("No"))
+        ' Mono's error providers keep a timer that fails once their control is gone, so their errors
+        ' are cleared with the panes.
+        For Each pane In GetType(frmMain).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Select(Function(x) x.GetValue(Main)).OfType(Of Form)()
+            For Each p In pane.GetType().GetProperties(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) GetType(ErrorProvider).IsAssignableFrom(x.PropertyType))
+                CType(p.GetValue(pane), ErrorProvider)?.Clear()
+            Next
+        Next
         Main.Dispose()
         Console.SetOut(New StreamWriter(Console.OpenStandardOutput()) With {.AutoFlush = True})
     End Sub

@@ -140,4 +140,56 @@ Public Class NavigationTests
             Next
         End Using
     End Sub
+    <Fact>
+    Public Sub EachKindOfVariableOpensItsPaneFromTheCommandPaneAndTheTreeAndGoesBack()
+        Using ed As New EditorHarness
+            Dim icon As frmIcon = OpenSortIcon(ed)
+            Dim tree As frmTree = ed.Field("mTreeView")
+            Dim kinds As New Dictionary(Of Button, String()) From {
+                {icon.btnResult, {"sorted", "mResultForm"}}, {icon.btnImport, {"sales", "mImportForm"}},
+                {icon.btnExport, {"sorted", "mExportForm"}}, {icon.btnParam, {"order", "mParamForm"}},
+                {icon.btnCache, {"sorted", "mCacheForm"}}}
+            For Each kind In kinds
+                EditorHarness.Send(ed.Field("mCommandForm"), NotifyCmd.OPEN_ICON_FORM, icon.TreeName, icon.TreeKey, "")
+                kind.Key.PerformClick()
+                Dim command As frmCommand = ed.Current
+                Dim pane As Form = ed.Field(kind.Value(1))
+                EditorHarness.Row(command, kind.Value(0), True)
+                Assert.Same(pane, ed.Current)
+                CType(EditorHarness.Member(pane, "btnCancel"), Button).PerformClick()
+                Assert.Same(command, ed.Current)
+                ' The same variable from the tree, where the command pane registered it.
+                tree.TreeView1.SelectedNode = tree.TreeView1.Nodes.Find(command.TreeKey & "\" & kind.Value(0), True)(0)
+                Application.DoEvents()
+                Assert.Same(pane, ed.Current)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TickingAConfiguredVariableMarksItsCommandIconMenuAndGroup()
+        Using ed As New EditorHarness
+            Dim icon As frmIcon = OpenSortIcon(ed)
+            icon.btnResult.PerformClick()
+            Dim command As frmCommand = ed.Current
+            Dim commandKey As String = command.TreeKey
+            ' Leaving the result pane for the command pane keeps its settings, which makes the variable valid.
+            EditorHarness.Row(command, "sorted", True)
+            EditorHarness.Send(ed.Field("mResultForm"), NotifyCmd.OPEN_COMMAND_FORM, command.TreeName, commandKey, "")
+            Dim table As clsTableLayoutPanel = EditorHarness.Member(command, "mPanel")
+            Dim check As CheckBox = table.GetControlFromPosition(1, table.FindRowByLabelText(0, "sorted"))
+            Assert.True(check.Enabled)
+            check.Checked = True
+            Application.DoEvents()
+            Dim tree As frmTree = ed.Field("mTreeView")
+            Dim keys() As String = splitStepPath(commandKey)
+            For Each key In keys
+                Assert.Equal(Color.Green, tree.TreeView1.Nodes.Find(key, True)(0).ForeColor)
+            Next
+            EditorHarness.Send(command, NotifyCmd.OPEN_MENU_FORM, "Summary\Summary", keys(1), "")
+            Dim menuTable As clsTableLayoutPanel = EditorHarness.Member(ed.Current, "mPanel")
+            ' The RESULT mark of the Sort row.
+            Assert.True(CType(menuTable.GetControlFromPosition(2, menuTable.FindRowByLabelText(1, "Sort")), clsCheckImage).Checked)
+        End Using
+    End Sub
 End Class
