@@ -192,4 +192,20 @@ Public Class NavigationTests
             Assert.True(CType(menuTable.GetControlFromPosition(2, menuTable.FindRowByLabelText(1, "Sort")), clsCheckImage).Checked)
         End Using
     End Sub
+    <Fact>
+    Public Sub RenamingAMenuFromItsPaneOrTheTreeReachesTheSerializer()
+        Using ed As New EditorHarness
+            AddMenu(ed)
+            EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
+            Dim menu As frmMenu = ed.Current
+            menu.cmbMenuName.Text = "Renamed"
+            EditorHarness.Member(menu, "menuNameComboBox_Validating", menu.cmbMenuName, New ComponentModel.CancelEventArgs)
+            Assert.Equal({"Renamed"}, MenuNames(ed))
+            Dim tree As frmTree = ed.Field("mTreeView")
+            Dim node As TreeNode = tree.TreeView1.Nodes.Find(menu.TreeKey, True)(0)
+            tree.TreeView1.SelectedNode = node
+            EditorHarness.Member(tree, "AfterLabelEdit", tree.TreeView1, New NodeLabelEditEventArgs(node, "FromTree"))
+            Assert.Equal({"FromTree"}, MenuNames(ed))
+        End Using
+    End Sub
 End Class
