@@ -146,14 +146,7 @@ namespace DaltaLix.Util
                 conn.Open();
                 AdomdDataReader r = new AdomdCommand(mdx, conn).ExecuteReader();
                 List<string> cols = new List<string>();
-                for (int i = 0; i < r.FieldCount; i++) cols.Add(r.GetName(i));
-                List<Dictionary<string, object>> rows = new List<Dictionary<string, object>>();
-                while (r.Read())
-                {
-                    Dictionary<string, object> row = new Dictionary<string, object>();
-                    for (int i = 0; i < cols.Count; i++) row[cols[i]] = r.GetValue(i);
-                    rows.Add(row);
-                }
+                List<Dictionary<string, object>> rows = ReadRows(r.FieldCount, r.GetName, r.Read, r.GetValue, cols);
                 r.Close();
                 Write(cols, rows, head);
                 return true;
@@ -180,14 +173,7 @@ namespace DaltaLix.Util
                 conn.Open();
                 OleDbDataReader r = new OleDbCommand(sql, conn).ExecuteReader();
                 List<string> cols = new List<string>();
-                for (int i = 0; i < r.FieldCount; i++) cols.Add(r.GetName(i));
-                List<Dictionary<string, object>> rows = new List<Dictionary<string, object>>();
-                while (r.Read())
-                {
-                    Dictionary<string, object> row = new Dictionary<string, object>();
-                    for (int i = 0; i < cols.Count; i++) row[cols[i]] = r.GetValue(i);
-                    rows.Add(row);
-                }
+                List<Dictionary<string, object>> rows = ReadRows(r.FieldCount, r.GetName, r.Read, r.GetValue, cols);
                 r.Close();
                 Write(cols, rows, head);
                 return true;
@@ -200,6 +186,23 @@ namespace DaltaLix.Util
             {
                 if (conn != null) conn.Close();
             }
+        }
+
+        /// <summary>
+        /// The rows of a data reader, column name to value; the names go to cols. The OLAP and the
+        /// OLE DB readers share no interface here, so their members are handed in.
+        /// </summary>
+        private static List<Dictionary<string, object>> ReadRows(int fieldCount, Func<int, string> name, Func<bool> read, Func<int, object> value, List<string> cols)
+        {
+            for (int i = 0; i < fieldCount; i++) cols.Add(name(i));
+            List<Dictionary<string, object>> rows = new List<Dictionary<string, object>>();
+            while (read())
+            {
+                Dictionary<string, object> row = new Dictionary<string, object>();
+                for (int i = 0; i < cols.Count; i++) row[cols[i]] = value(i);
+                rows.Add(row);
+            }
+            return rows;
         }
 
         /// <summary>
