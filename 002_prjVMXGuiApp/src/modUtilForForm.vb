@@ -774,7 +774,7 @@ FINISH:
         REGIST_PARAM_NODE = 414
         REGIST_CACHE_NODE = 415
         REGIST_DETAIL_NODE = 451
-        ' Handled, and sent by nobody
+        ' Commands of their own
         OPEN_DIALOG = 601
         SET_ARG = 602
         SET_MENU = 603
