@@ -7,37 +7,21 @@ Imports prjVMXGuiApp
 ''' <summary>
 ''' Each settings pane's job: GetMement writes the pane into the serializer's proxy, and a fresh
 ''' pane's SetMement shows it again. The flow is Sales(1) -> Sort(2) -> Summary(3), with a menu on
-''' Summary, laid out in a temp folder in the formats the readers expect.
+''' Summary, laid out in a temp folder by the host stand-in.
 ''' </summary>
 Public Class PanesTests
 
-    ''' <summary>The one host method the column lookups call: a CSV of "name,type" per column.</summary>
-    Public Class ColumnHost
-        Public Calls As New List(Of String)
-        Public Function getDataColInfomation(ByVal node As Integer, ByVal table As String) As String
-            Calls.Add(node & "," & table)
-            Dim cols As String = If(table = "summary", "region,1" & vbCrLf & "total,3", "region,1" & vbCrLf & "amount,2")
-            Dim p As String = Path.Combine(Path.GetTempPath(), "panes.colinfo." & node & "." & table & ".csv")
-            File.WriteAllText(p, cols & vbCrLf)
-            Return p
-        End Function
-    End Class
-
-    Private ReadOnly mHost As New ColumnHost
+    Private ReadOnly mHost As vmxhost.SampleHost
+    Private ReadOnly mOutput As New StringWriter
     Private ReadOnly mSerializer As clsSerializer
     Private Const Menu As String = "3\sigM\"
 
     Public Sub New()
         Dim root As String = Path.Combine(Path.GetTempPath(), "panes." & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(root)
-        W(root, "iconNameListFile.txt", "name,key,ifo", "Sales,1,vdmNode1.ifo", "Sort,2,vdmNode2.ifo", "Summary,3,vdmNode3.ifo")
-        W(root, "sysProcCallSpec.txt", "sys_proc(1,?sales);", "sys_proc(2,sales,?sorted);", "sys_proc(3,sorted,?summary);")
-        W(root, "ListOfIconLinkInfo.txt", "srcNode,srcTable,dstNode,dstTable", "1,sales,2,sales", "2,sorted,3,sorted")
-        W(root, "vdmNode1.ifo", "function=readTable", "data_file=sales.csv")
-        W(root, "vdmNode2.ifo", "function=sort", "order=desc", "column=amount")
-        W(root, "vdmNode3.ifo", "function=aggregate", "group=region")
-        W(root, "vdmNode3.table_graph_view.$$$.ifo", "sheet1.size=6,4", "sheet1.unit=inch", "sheet1.dpi=96", "sheet1.data=summary-x")
-
+        ' The host stand-in's sample flow; its column lookups print their calls.
+        mHost = New vmxhost.SampleHost(root)
+        mHost.LayOut()
+        Console.SetOut(mOutput)
         MenuValidator.ClearSignature()
         IconIDValidator.ClearSignature()
         clsIconProxy.ClearSignature()
@@ -47,10 +31,6 @@ Public Class PanesTests
         mSerializer = New clsSerializer(New clsVdmNodeIfoCollection(root), root)
         mSerializer.Load(root)
         mSerializer.UpdateStatus(NotifyCmd.INSTALL_MENU, "Summary", "3", "Menu", "sigM")
-    End Sub
-
-    Private Shared Sub W(ByVal root As String, ByVal name As String, ByVal ParamArray lines() As String)
-        File.WriteAllText(Path.Combine(root, name), String.Join(vbCrLf, lines) & vbCrLf)
     End Sub
 
     ''' <summary>The proxy at the tree key, stamped with the key as frmMain's loadRightPain does.</summary>
@@ -96,7 +76,7 @@ Public Class PanesTests
         Dim m As clsResult = Proxy(Menu & "3\RESULT\summary")
         Using f As New frmResult
             f.SetMement(m)
-            Assert.Contains("3,summary", mHost.Calls)
+            Assert.Contains("getDataColInfomation(3, summary)", mOutput.ToString())
             Assert.Equal({"region", "total"}, m.Table.ColNameList.ToArray())
             Assert.Equal("3", f.grdTableColumns.Item(2, 1).Value)
             Assert.Equal(1, f.grdGraphSize.Rows.Count)
@@ -217,7 +197,7 @@ Public Class PanesTests
         ' column: the columns of the icon's input var, through the host.
         Using f As New frmParam
             f.SetMement(Proxy(Menu & "2\PARAM\column"))
-            Assert.Equal({"region", "amount"}, f.cmbDefaultStatic.Items.Cast(Of String).ToArray())
+            Assert.Equal({"region", "month", "amount"}, f.cmbDefaultStatic.Items.Cast(Of String).ToArray())
         End Using
     End Sub
 
