@@ -41,6 +41,9 @@ Public Class frmResult
         initTableColumnsGrid()
         initGraphSizeGrid()
         mDraggableTableCollist = New clsDraggableDataGridView(Me.grdTableColumns)
+        ' The pager grid is made now: Mono moves a new grid's current cell to its first row when it
+        ' is first shown, which would otherwise replace the default that SetMement selected.
+        Dim h As IntPtr = Me.grdTablePagerRows.Handle
 
         AddHandler rdoHelpDisable.CheckedChanged, AddressOf toggleHelpStatusChanged
         AddHandler rdoUseSameHelp.CheckedChanged, AddressOf toggleHelpStatusChanged

@@ -115,6 +115,20 @@ Public Class PanesTests
     End Sub
 
     <Fact>
+    Public Sub ResultPagerDefaultStaysWhenTheTableTabIsFirstShown()
+        Dim m As clsResult = Proxy(Menu & "3\RESULT\summary")
+        m.Table.PagerItemDefault = 50
+        Using f As New frmResult
+            f.SetMement(m)
+            f.Show()
+            f.TabControl1.SelectedTab = f.tabTable
+            Application.DoEvents()
+            f.GetMement(m)
+        End Using
+        Assert.Equal(50, m.Table.PagerItemDefault)
+    End Sub
+
+    <Fact>
     Public Sub ImportFillsIconsFromTheProjectAndRejectsEmptyModes()
         Dim m As clsImport = Proxy(Menu & "3\IMPORT\sorted")
         Using f As New frmImport
