@@ -23,6 +23,9 @@ Public Class EditorHarness
         Main = New frmMain(Host, Me.Root, Host.LayOut())
         Main.Show()
         Application.DoEvents()
+        For Each pane In GetType(frmMain).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Select(Function(x) x.GetValue(Main)).OfType(Of Form)()
+            Quiet(pane)
+        Next
     End Sub
 
     ''' <summary>A private field of frmMain: a pane, the serializer or the current pane.</summary>
@@ -35,6 +38,16 @@ Public Class EditorHarness
             Return CType(Field("mCurrentForm"), Form)
         End Get
     End Property
+
+    ''' <summary>
+    ''' Stops the form's error providers from blinking. Mono's blink timer goes on after an error is
+    ''' cleared and then fails, which a test, faster than a user, would meet in a later dialog.
+    ''' </summary>
+    Public Shared Sub Quiet(ByVal f As Form)
+        For Each p In f.GetType().GetProperties(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) GetType(ErrorProvider).IsAssignableFrom(x.PropertyType))
+            CType(p.GetValue(f), ErrorProvider).BlinkStyle = ErrorBlinkStyle.NeverBlink
+        Next
+    End Sub
 
     ''' <summary>A private member of a pane: a field's value, or a handler called with args.</summary>
     Public Shared Function Member(ByVal obj As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
@@ -127,13 +140,6 @@ Public Class EditorHarness
     ''' <summary>Closes the editor answering No to the save question.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         If Main.Visible Then OnDialog(AddressOf Main.Close, Click("No"))
-        ' Mono's error providers keep a timer that fails once their control is gone, so their errors
-        ' are cleared with the panes.
-        For Each pane In GetType(frmMain).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Select(Function(x) x.GetValue(Main)).OfType(Of Form)()
-            For Each p In pane.GetType().GetProperties(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) GetType(ErrorProvider).IsAssignableFrom(x.PropertyType))
-                CType(p.GetValue(pane), ErrorProvider)?.Clear()
-            Next
-        Next
         Main.Dispose()
         Console.SetOut(New StreamWriter(Console.OpenStandardOutput()) With {.AutoFlush = True})
     End Sub

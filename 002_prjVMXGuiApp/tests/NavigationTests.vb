@@ -15,6 +15,7 @@ Public Class NavigationTests
         EditorHarness.OnDialog(Sub() group.btnAddMenu.PerformClick(),
                                Sub(f)
                                    Dim dlg As dlgGetItemText = f
+                                   EditorHarness.Quiet(dlg)
                                    If names IsNot Nothing AndAlso pending.Count < names.Length Then errors.Add(dlg.errProvider.GetError(dlg.txtItemName))
                                    If pending.Count > 0 Then dlg.ItemText = pending.Dequeue()
                                    ' Leaving the text box for the OK button validates it, as a click does.
