@@ -49,6 +49,28 @@ Public Class EditorHarness
         Next
     End Sub
 
+    ''' <summary>
+    ''' Adds a menu to the group pane shown at start (Summary) through the name dialog: with the
+    ''' proposed name, or trying names in turn; returns the reason each refused name got.
+    ''' </summary>
+    Public Function AddMenu(Optional ByVal names() As String = Nothing) As List(Of String)
+        Dim group As frmMenuGroup = Field("mMenuGroupForm")
+        Dim errors As New List(Of String)
+        Dim pending As New Queue(Of String)(If(names, {}))
+        ' One name a tick: the dialog stays open while the name is refused, with the reason beside it.
+        OnDialog(Sub() group.btnAddMenu.PerformClick(),
+                 Sub(f)
+                     Dim dlg As dlgGetItemText = f
+                     Quiet(dlg)
+                     If names IsNot Nothing AndAlso pending.Count < names.Length Then errors.Add(dlg.errProvider.GetError(dlg.txtItemName))
+                     If pending.Count > 0 Then dlg.ItemText = pending.Dequeue()
+                     ' Leaving the text box for the OK button validates it, as a click does.
+                     Member(dlg, "txtItemName_Validated", dlg.txtItemName, EventArgs.Empty)
+                     dlg.OK_Button.PerformClick()
+                 End Sub)
+        Return errors
+    End Function
+
     ''' <summary>A private member of a pane: a field's value, or a handler called with args.</summary>
     Public Shared Function Member(ByVal obj As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance

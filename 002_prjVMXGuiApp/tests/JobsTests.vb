@@ -21,19 +21,12 @@ Public Class JobsTests
         Return EditorHarness.AllControls(ed.Main).OfType(Of Label).Select(Function(l) l.Text)
     End Function
 
-    ''' <summary>Adds a menu on the group pane shown at start (Summary), taking the proposed name; returns its signature.</summary>
-    Private Shared Function AddMenu(ByVal ed As EditorHarness) As String
-        Dim group As frmMenuGroup = ed.Field("mMenuGroupForm")
-        EditorHarness.OnDialog(AddressOf group.btnAddMenu.PerformClick, EditorHarness.Click("OK"))
-        Return CStr(CType(GetType(frmMenuGroup).GetField("mMenuNameToKey", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(group), Hashtable)("Summary"))
-    End Function
-
     <Fact>
     Public Sub SaveWritesOneFilePerIconAndTheRestartedEditorShowsTheMenu()
         Dim root As String
         Using ed As New EditorHarness
             root = ed.Root
-            AddMenu(ed)
+            ed.AddMenu()
             Assert.Null(EditorHarness.OnDialog(AddressOf ed.Main.saveToolStripMenuItem.PerformClick, EditorHarness.Click("OK")))
             Assert.Equal(AllSaved, Saved(root))
             Assert.Contains(vbTab & "menu" & vbTab & "Summary", File.ReadAllText(Path.Combine(root, "VMXGuiDefinition.txt")))
@@ -65,7 +58,7 @@ Public Class JobsTests
     <Fact>
     Public Sub ClearDeletesTheSavedFilesAndReloadsEmptyAndCancelKeepsThem()
         Using ed As New EditorHarness
-            AddMenu(ed)
+            ed.AddMenu()
             ed.Main.saveToolStripMenuItem.PerformClick()
             EditorHarness.OnDialog(AddressOf ed.Main.clearToolStripMenuItem.PerformClick, EditorHarness.Click("Cancel"))
             Assert.Equal(AllSaved, Saved(ed.Root))
@@ -78,7 +71,8 @@ Public Class JobsTests
     <Fact>
     Public Sub QuitYesStaysOnAFieldInErrorElseSavesAndStopsTheBlinkAndNoClosesUnsaved()
         Using ed As New EditorHarness
-            Dim sig As String = AddMenu(ed)
+            ed.AddMenu()
+            Dim sig As String = CStr(CType(EditorHarness.Member(ed.Field("mMenuGroupForm"), "mMenuNameToKey"), Hashtable)("Summary"))
             EditorHarness.Send(ed.Field("mMenuGroupForm"), NotifyCmd.OPEN_ICON_FORM, "Summary\Summary\Sort", "3\" & sig & "\2", "3")
             Dim param As frmParam = ed.Field("mParamForm")
             param.errProvider.SetError(param.txtLabel, "empty")

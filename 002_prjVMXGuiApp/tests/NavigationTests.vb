@@ -6,25 +6,6 @@ Imports prjVMXGuiApp
 ''' </summary>
 Public Class NavigationTests
 
-    ''' <summary>Adds a menu to the Summary group through the name dialog, accepting what it proposes.</summary>
-    Private Shared Function AddMenu(ByVal ed As EditorHarness, Optional ByVal names() As String = Nothing) As List(Of String)
-        Dim group As frmMenuGroup = ed.Field("mMenuGroupForm")
-        Dim errors As New List(Of String)
-        Dim pending As New Queue(Of String)(If(names, {}))
-        ' One name a tick: the dialog stays open while the name is refused, with the reason beside it.
-        EditorHarness.OnDialog(Sub() group.btnAddMenu.PerformClick(),
-                               Sub(f)
-                                   Dim dlg As dlgGetItemText = f
-                                   EditorHarness.Quiet(dlg)
-                                   If names IsNot Nothing AndAlso pending.Count < names.Length Then errors.Add(dlg.errProvider.GetError(dlg.txtItemName))
-                                   If pending.Count > 0 Then dlg.ItemText = pending.Dequeue()
-                                   ' Leaving the text box for the OK button validates it, as a click does.
-                                   EditorHarness.Member(dlg, "txtItemName_Validated", dlg.txtItemName, EventArgs.Empty)
-                                   dlg.OK_Button.PerformClick()
-                               End Sub)
-        Return errors
-    End Function
-
     Private Shared Function MenuNames(ByVal ed As EditorHarness) As IEnumerable(Of String)
         Dim group As clsMenuGroupProxy = CType(ed.Field("mSerializer"), clsSerializer).GetMement("3")
         Return group.MenuList.Cast(Of clsMenuProxy)().Select(Function(m) m.Name)
@@ -37,7 +18,7 @@ Public Class NavigationTests
 
     ''' <summary>Opens the Summary menu, then the Sort icon in it.</summary>
     Private Shared Function OpenSortIcon(ByVal ed As EditorHarness) As frmIcon
-        AddMenu(ed)
+        ed.AddMenu()
         EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
         EditorHarness.Row(ed.Field("mMenuForm"), "Sort", True)
         Return ed.Current
@@ -60,8 +41,8 @@ Public Class NavigationTests
     <Fact>
     Public Sub AddingAMenuChecksItsNameAndShowsItInTableTreeAndSerializer()
         Using ed As New EditorHarness
-            AddMenu(ed)
-            Dim errors As List(Of String) = AddMenu(ed, {"", "Summary", "Second"})
+            ed.AddMenu()
+            Dim errors As List(Of String) = ed.AddMenu({"", "Summary", "Second"})
             Assert.Equal("メニュー名を指定してください。", errors(0))
             Assert.Contains("すでに使用されています", errors(1))
             Assert.Equal({"Summary", "Second"}, MenuNames(ed))
@@ -74,7 +55,7 @@ Public Class NavigationTests
     Public Sub DeletingAMenuRemovesItFromTableTreeAndSerializer()
         Using ed As New EditorHarness
             Dim group As frmMenuGroup = ed.Field("mMenuGroupForm")
-            AddMenu(ed)
+            ed.AddMenu()
             EditorHarness.Row(group, "Summary")
             EditorHarness.OnDialog(Sub() group.btnDeleteMenu.PerformClick(), EditorHarness.Click("OK"))
             Assert.Empty(MenuNames(ed))
@@ -86,7 +67,7 @@ Public Class NavigationTests
     <Fact>
     Public Sub OpeningAMenuAndItsDetailAndGoingBack()
         Using ed As New EditorHarness
-            AddMenu(ed)
+            ed.AddMenu()
             EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
             Dim menu As frmMenu = ed.Current
             Assert.Same(ed.Field("mMenuForm"), menu)
@@ -196,7 +177,7 @@ Public Class NavigationTests
     <Fact>
     Public Sub RenamingAMenuFromItsPaneOrTheTreeReachesTheSerializer()
         Using ed As New EditorHarness
-            AddMenu(ed)
+            ed.AddMenu()
             EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
             Dim menu As frmMenu = ed.Current
             menu.cmbMenuName.Text = "Renamed"
