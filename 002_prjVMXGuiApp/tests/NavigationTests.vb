@@ -18,9 +18,14 @@ Public Class NavigationTests
 
     ''' <summary>Opens the Summary menu, then the Sort icon in it.</summary>
     Private Shared Function OpenSortIcon(ByVal ed As EditorHarness) As frmIcon
+        EditorHarness.Row(OpenMenu(ed), "Sort", True)
+        Return ed.Current
+    End Function
+
+    ''' <summary>Adds the Summary menu and opens it from the group pane.</summary>
+    Private Shared Function OpenMenu(ByVal ed As EditorHarness) As frmMenu
         ed.AddMenu()
         EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
-        EditorHarness.Row(ed.Field("mMenuForm"), "Sort", True)
         Return ed.Current
     End Function
 
@@ -67,9 +72,7 @@ Public Class NavigationTests
     <Fact>
     Public Sub OpeningAMenuAndItsDetailAndGoingBack()
         Using ed As New EditorHarness
-            ed.AddMenu()
-            EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
-            Dim menu As frmMenu = ed.Current
+            Dim menu As frmMenu = OpenMenu(ed)
             Assert.Same(ed.Field("mMenuForm"), menu)
             Assert.Equal({"Summary"}, menu.cmbMenuName.Items.Cast(Of String)())
             For Each icon In {"Sales", "Sort", "Summary"}
@@ -174,12 +177,11 @@ Public Class NavigationTests
             Assert.True(CType(menuTable.GetControlFromPosition(2, menuTable.FindRowByLabelText(1, "Sort")), clsCheckImage).Checked)
         End Using
     End Sub
+
     <Fact>
     Public Sub RenamingAMenuFromItsPaneOrTheTreeReachesTheSerializer()
         Using ed As New EditorHarness
-            ed.AddMenu()
-            EditorHarness.Row(ed.Field("mMenuGroupForm"), "Summary", True)
-            Dim menu As frmMenu = ed.Current
+            Dim menu As frmMenu = OpenMenu(ed)
             menu.cmbMenuName.Text = "Renamed"
             EditorHarness.Member(menu, "menuNameComboBox_Validating", menu.cmbMenuName, New ComponentModel.CancelEventArgs)
             Assert.Equal({"Renamed"}, MenuNames(ed))
