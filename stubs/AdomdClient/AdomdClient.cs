@@ -100,7 +100,8 @@ namespace Microsoft.AnalysisServices.AdomdClient
                 foreach (JsonElement c in r.EnumerateArray())
                 {
                     object v = AdomdConnection.Value(c);
-                    string f = v == null ? "" : ((System.IFormattable)v).ToString(formats[i++], CultureInfo.InvariantCulture);
+                    string format = formats[i++];
+                    string f = v == null ? "" : ((System.IFormattable)v).ToString(format, CultureInfo.InvariantCulture);
                     cs.Cells.Add(new Cell { Value = v, FormattedValue = f });
                 }
             }
