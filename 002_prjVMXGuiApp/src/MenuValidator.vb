@@ -17,11 +17,14 @@ Public Class MenuValidator
 		If MenuNameToSignature Is Nothing Then MenuNameToSignature = New Hashtable
 
 		' The old name is released only when this signature owns it, so a rename frees the
-		' previous entry but leaves another signature's entry alone.
+		' previous entry but leaves another signature's entry alone. A refused new name gives it
+		' back below.
+		Dim released As Boolean = False
 		If oldMenuName IsNot Nothing AndAlso MenuNameToSignature.ContainsKey(oldMenuName) Then
 			oldSignature = CStr(MenuNameToSignature(oldMenuName))
 			If signature = oldSignature Then
 				MenuNameToSignature.Remove(oldMenuName)
+				released = True
 			End If
 		End If
 
@@ -41,6 +44,7 @@ Public Class MenuValidator
 				End If
 			End If
 		End If
+		If msg IsNot Nothing AndAlso released Then MenuNameToSignature.Add(oldMenuName, signature)
 
 		Return msg
 	End Function

@@ -32,6 +32,8 @@ Public Class frmIcon
 
         observable = New clsObservable(Me)
         observable.isNotifyMode = True
+        ' Save, export and quit-with-save are refused while the alias is in error.
+        attachError(errProvider, txtIconID)
 
         mIconSignature = Nothing
         mOldIconID = Nothing
@@ -171,8 +173,10 @@ Public Class frmIcon
     End Sub
 
     Private Sub txtIconID_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtIconID.Validated
-        ' Clears the error set in Validating once the value is accepted.
+        ' Clears the error set in Validating once the value is accepted; the accepted alias is the
+        ' one the next change releases.
         errProvider.SetError(txtIconID, "")
+        mOldIconID = txtIconID.Text
     End Sub
 
 End Class

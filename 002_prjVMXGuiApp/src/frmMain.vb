@@ -107,6 +107,8 @@ Public Class frmMain
             End If
 
             mCurrentForm = Nothing
+            ' A reload (初期化) replaces the panes, so the old ones' errors no longer count.
+            detachPaneErrors()
 
             mNodes = New clsVdmNodeIfoCollection(ProjectRoot)
 
@@ -488,6 +490,7 @@ Public Class frmMain
                 key = CStr(args(2))
                 name = CStr(args(3))
                 loadRightPain(mCommandForm, mCommandForm.controllist, CStr(args(1)), key)
+                mCommandForm.UpdateStatus(NotifyCmd.SET_ARG)
 
             Case NotifyCmd.OPEN_RESULT_FORM
                 key = CStr(args(2))
@@ -518,6 +521,7 @@ Public Class frmMain
                 key = CStr(args(2))
                 name = CStr(args(3))
                 loadRightPain(mCommandForm, mCommandForm.controllist, CStr(args(1)), key, True)
+                mCommandForm.UpdateStatus(NotifyCmd.SET_ARG)
 
             Case NotifyCmd.RESTORE_MENU_FORM
                 key = CStr(args(2))
@@ -560,8 +564,19 @@ Public Class frmMain
         mSerializer.Dump()
     End Sub
 
+    ''' <summary>
+    ''' The panes that register their error providers with attachError take them out of
+    ''' checkValidated, before they are replaced or disposed.
+    ''' </summary>
+    Private Sub detachPaneErrors()
+        If mParamForm Is Nothing Then Return
+        detachError(mParamForm.errProvider)
+        detachError(mIconForm.errProvider)
+    End Sub
+
     Private Sub disposeChildForms()
 
+        detachPaneErrors()
         mMenuGroupForm.Dispose()
         mMenuGroupForm = Nothing
         mMenuForm.Dispose()

@@ -482,9 +482,11 @@ Public Class frmMenu
             mMenuLabelChanged = False
             Dim key As String
 
-            ' An item still selected is renamed without the duplicate or empty-name checks below.
+            ' An item still selected is renamed with only the registry's check, without the
+            ' duplicate or empty-name checks below.
             If (cmbMenuName.SelectedIndex >= 0) Then
                 key = CStr(cmbMenuName.Items(cmbMenuName.SelectedIndex))
+                If Not takeMenuName(key, e) Then Return
                 cmbMenuName.Items(cmbMenuName.SelectedIndex) = cmbMenuName.Text
             Else
                 key = CStr(cmbMenuName.Items(mLastIndex))
@@ -500,6 +502,8 @@ Public Class frmMenu
                     MsgBox("メニュー名を指定してください", MsgBoxStyle.OkOnly, "Web分析メニュー設定")
                     cmbMenuName.Text = key
                     Return
+                ElseIf Not takeMenuName(key, e) Then
+                    Return
                 Else
                     cmbMenuName.Items(mLastIndex) = cmbMenuName.Text
                 End If
@@ -512,6 +516,19 @@ Public Class frmMenu
             observable.Notify(NotifyCmd.SET_MENU_TITLE, TreeName, TreeKey, cmbMenuName.Text, value)
         End If
     End Sub
+
+    ''' <summary>
+    ''' Takes the combo's text in the menu-name registry of all groups, freeing the old name. A
+    ''' taken name is refused with the registry's message, and the old name comes back.
+    ''' </summary>
+    Private Function takeMenuName(ByVal oldName As String, ByVal e As CancelEventArgs) As Boolean
+        Dim msg As String = MenuValidator.CheckMenuName(cmbMenuName.Text, CStr(mMenuNameToSignature(oldName)), oldName)
+        If msg Is Nothing Then Return True
+        e.Cancel = True
+        MsgBox(msg, MsgBoxStyle.OkOnly, "Web分析メニュー設定")
+        cmbMenuName.Text = oldName
+        Return False
+    End Function
 
 
     Private Sub okButton_Click(ByVal sender As Object, ByVal e As EventArgs)

@@ -422,6 +422,9 @@ Public Class frmMenuGroup
 
                 RemoveMenu(lb.Text)
                 observable.Notify(NotifyCmd.UNINSTALL_MENU, Me.TreeName, Me.TreeKey, lb.Text)
+                ' The row is gone, so nothing stays selected, as after SetMement.
+                Me.mSelectedRow = -1
+                Me.btnDeleteMenu.Enabled = False
 
             End If
 

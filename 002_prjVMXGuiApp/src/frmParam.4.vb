@@ -168,6 +168,11 @@ Partial Public Class frmParam : Inherits System.Windows.Forms.Form : Implements 
                 End If
 
             ElseIf type = "integer" OrElse type = "float" Then
+                ' The default sources that boolean disables come back, as for string.
+                rdoDefaultIcon.Enabled = True
+                rdoDefaultServerFile.Enabled = True
+                btnDefaultInputColname.Enabled = True
+                cmbDefaultInputVarname.Enabled = True
                 ' Numeric types always use a text control, whatever was selected before.
                 control = "text"
                 cmbControl.DataSource = mDsControlNumeric

@@ -39,6 +39,9 @@ Public Class frmTree
         mMenuGroupIndex = 0
         mLastSelectedNode = Nothing
         mLastMement = Nothing
+        ' Sent as the last key of a choice in the tree, which frmMain needs to light the route
+        ' even before any key is registered.
+        mLastKey = ""
 
         observable = New clsObservable(Me)
         observable.isNotifyMode = True
@@ -110,10 +113,11 @@ Public Class frmTree
             Case modUtilForForm.NotifyCmd.CHANGE_TITLE
                 Dim title As String = args(3)
                 Dim name As String = args(4)
-                If mLastSelectedNode IsNot Nothing Then
-                    node = mLastSelectedNode
-                    ' This climbs to the menu node at level 1. If the last selection is a group
-                    ' node at level 0, the check below fails and nothing is renamed.
+                ' The sender's key names the renamed menu's own node, whatever the tree shows.
+                node = SearchNodeByKey(args(2))
+                If node IsNot Nothing Then
+                    ' This climbs to the menu node at level 1. If the key is a group node at
+                    ' level 0, the check below fails and nothing is renamed.
                     While node.Level > 1
                         node = node.Parent
                     End While
@@ -515,6 +519,14 @@ Public Class frmTree
             ' CHANGE_TITLE message afterwards rewrites the node's Name.
             Dim tmp() As String = Split(node.Name, "\")
             Dim name As String = tmp(tmp.Length - 1)
+            ' The last key segment is the menu's signature in the menu-name registry of all
+            ' groups; a name that another menu holds is refused like a blank one.
+            Dim msg As String = MenuValidator.CheckMenuName(e.Label, name, node.Text)
+            If msg IsNot Nothing Then
+                MsgBox(msg, MsgBoxStyle.OkOnly, "Web分析メニュー設定")
+                e.CancelEdit = True
+                Return
+            End If
             observable.Notify( _
                     modUtilForForm.NotifyCmd.SET_MENU_TITLE, _
                     node.FullPath, _
@@ -600,6 +612,8 @@ Public Class frmTree
     ''--------------------------------------------------------------------
     Public Sub SetMement(ByVal mement As clsMement) Implements IOriginator.SetMement
         mLastMement = mement
+        ' The tree follows the pane that opens: the node of its key becomes the selection.
+        selectNode(SearchNodeByKey(mement.TreeKey))
     End Sub
     '----------------------------------------------------
     '　メニューノードの選択

@@ -4,7 +4,7 @@ Imports prjVMXGuiApp
 
 ''' <summary>
 ''' Opens the editor the way clsStart does, on a fresh copy of the host stand-in's sample flow
-''' (Sales(1) -> Sort(2) -> Summary(3)), and answers the dialogs it opens.
+''' (Sales(1) -> Sort(2) -> Summary(3), Sort -> Score(4)), and answers the dialogs it opens.
 ''' </summary>
 Public Class EditorHarness
     Implements IDisposable

@@ -6,7 +6,7 @@ Imports prjVMXGuiApp
 ''' <summary>
 ''' The main window's jobs (保存, エクスポート, 初期化, 終了), the host-call test screen, and the
 ''' rules the jobs rest on, in the started editor on the host stand-in's sample flow
-''' (Sales(1) -> Sort(2) -> Summary(3)) with the helper stand-ins in the install folder.
+''' (Sales(1) -> Sort(2) -> Summary(3), Sort -> Score(4)) with the helper stand-ins in the install folder.
 ''' </summary>
 Public Class JobsTests
 
@@ -14,7 +14,7 @@ Public Class JobsTests
         Return Directory.GetFiles(root, "vdmNode*.__result.for.vmxifo", SearchOption.AllDirectories).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f).ToArray()
     End Function
 
-    Private Shared ReadOnly AllSaved() As String = {"vdmNode1.__result.for.vmxifo", "vdmNode2.__result.for.vmxifo", "vdmNode3.__result.for.vmxifo"}
+    Private Shared ReadOnly AllSaved() As String = {"vdmNode1.__result.for.vmxifo", "vdmNode2.__result.for.vmxifo", "vdmNode3.__result.for.vmxifo", "vdmNode4.__result.for.vmxifo"}
 
     ''' <summary>The labels in the editor's window, the shown pane's rows among them.</summary>
     Private Shared Function Shown(ByVal ed As EditorHarness) As IEnumerable(Of String)
@@ -62,9 +62,15 @@ Public Class JobsTests
             ed.Main.saveToolStripMenuItem.PerformClick()
             EditorHarness.OnDialog(AddressOf ed.Main.clearToolStripMenuItem.PerformClick, EditorHarness.Click("Cancel"))
             Assert.Equal(AllSaved, Saved(ed.Root))
+            ' A pane in error when the editor is cleared does not hold up the reloaded editor's save.
+            Dim param As frmParam = ed.Field("mParamForm")
+            param.errProvider.SetError(param.txtMax, "abc")
             Assert.Contains("全ての設定を削除し初期状態に戻します。", EditorHarness.OnDialog(AddressOf ed.Main.clearToolStripMenuItem.PerformClick, EditorHarness.Click("OK")))
             Assert.Empty(Saved(ed.Root))
             Assert.DoesNotContain("Summary", Shown(ed))
+            ed.AddMenu()
+            Assert.Null(EditorHarness.OnDialog(AddressOf ed.Main.saveToolStripMenuItem.PerformClick, EditorHarness.Click("OK")))
+            Assert.Equal(AllSaved, Saved(ed.Root))
         End Using
     End Sub
 
@@ -147,8 +153,8 @@ Public Class JobsTests
         sort.Save(Path.Combine(root, AllSaved(1)))
         Using ed As New EditorHarness(root)
             Dim icons As IEnumerable(Of clsIcon) = CType(ed.Field("mSerializer"), clsSerializer).IconList.Cast(Of clsIcon)
-            Assert.Equal(3, icons.Select(Function(i) i.Signature).Distinct().Count())
-            Assert.Equal({"Sales", "Sales2", "Summary"}, icons.Select(Function(i) i.AliasName).OrderBy(Function(a) a))
+            Assert.Equal(4, icons.Select(Function(i) i.Signature).Distinct().Count())
+            Assert.Equal({"Sales", "Sales2", "Score", "Summary"}, icons.Select(Function(i) i.AliasName).OrderBy(Function(a) a))
         End Using
     End Sub
 

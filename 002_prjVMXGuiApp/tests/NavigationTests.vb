@@ -40,6 +40,12 @@ Public Class NavigationTests
             Assert.Equal("2", group.TreeKey)
             Assert.Contains("changeArrowColorForVMX(1, 2)", ed.Output.ToString())
             Assert.DoesNotContain("changeArrowColorForVMX(2, 3)", ed.Output.ToString())
+            ' The same from the tree, before any command pane has opened.
+            ed.Output.GetStringBuilder().Clear()
+            Dim tree As TreeView = CType(ed.Field("mTreeView"), frmTree).TreeView1
+            tree.SelectedNode = tree.Nodes.Find("3", False)(0)
+            Application.DoEvents()
+            Assert.Contains("changeArrowColorForVMX(2, 3)", ed.Output.ToString())
         End Using
     End Sub
 
@@ -87,18 +93,24 @@ Public Class NavigationTests
     End Sub
 
     <Fact>
-    Public Sub AnIconsAliasMustNotBeTakenByAnother()
+    Public Sub AnIconsAliasMustNotBeTakenByAnotherAndARefusedOneBlocksSave()
         Using ed As New EditorHarness
             Dim icon As frmIcon = OpenSortIcon(ed)
+            ' Leaving the box validates it, and an accepted alias is then validated, as the control does.
             Dim validating = Function(text As String)
                                  icon.txtIconID.Text = text
                                  Dim e As New ComponentModel.CancelEventArgs
                                  EditorHarness.Member(icon, "txtIconID_Validating", icon.txtIconID, e)
+                                 If Not e.Cancel Then EditorHarness.Member(icon, "txtIconID_Validated", icon.txtIconID, EventArgs.Empty)
                                  Return e.Cancel
                              End Function
             Assert.True(validating("Sales"))
+            Assert.Contains("先にエラーを修正してください", EditorHarness.OnDialog(AddressOf ed.Main.saveToolStripMenuItem.PerformClick, EditorHarness.Click("OK")))
             Assert.True(validating(""))
+            ' An alias changed twice in one visit frees the first.
+            Assert.False(validating("Alpha1"))
             Assert.False(validating("Sorted"))
+            Assert.False(IconIDValidator.IconIDToSignature.ContainsKey("Alpha1"))
             EditorHarness.Send(icon, NotifyCmd.OPEN_MENU_GROUP_FORM, "Summary", "3", "")
             Dim nodes As clsVdmNodeIfoCollection = ed.Field("mNodes")
             Assert.Equal("Sorted", nodes.GetNodeByKey(2).AliasName)
@@ -106,19 +118,22 @@ Public Class NavigationTests
     End Sub
 
     <Fact>
-    Public Sub EachCommandOfAnIconListsItsVariablesAndBlinksTheIcon()
+    Public Sub EachCommandOfAnIconNamesItselfListsItsVariablesAndBlinksTheIcon()
         Using ed As New EditorHarness
             Dim icon As frmIcon = OpenSortIcon(ed)
+            ' The column header first, then the variables.
             Dim expected As New Dictionary(Of Button, String()) From {
-                {icon.btnResult, {"sorted"}}, {icon.btnImport, {"sales"}}, {icon.btnExport, {"sorted"}},
-                {icon.btnParam, {"order", "column"}}, {icon.btnCache, {"sorted"}}}
+                {icon.btnResult, {"出力結果名", "sorted"}}, {icon.btnImport, {"入力データ名", "sales"}}, {icon.btnExport, {"出力結果名", "sorted"}},
+                {icon.btnParam, {"パラメータ", "order", "column"}}, {icon.btnCache, {"出力結果名", "sorted"}}}
             For Each pair In expected
                 ed.Output.GetStringBuilder().Clear()
                 EditorHarness.Send(ed.Field("mCommandForm"), NotifyCmd.OPEN_ICON_FORM, icon.TreeName, icon.TreeKey, "")
                 pair.Key.PerformClick()
                 Dim command As frmCommand = ed.Current
                 Assert.Same(ed.Field("mCommandForm"), command)
-                For Each v In pair.Value
+                Assert.Equal(pair.Value(0), CType(EditorHarness.Member(command, "nameLabel"), Label).Text)
+                Assert.StartsWith(pair.Value(0) & "をダブルクリックして", command.lblFormDescription.Text)
+                For Each v In pair.Value.Skip(1)
                     Assert.NotNull(EditorHarness.Row(command, v))
                 Next
                 Assert.Contains("startBlink(2)", ed.Output.ToString())
@@ -152,6 +167,57 @@ Public Class NavigationTests
     End Sub
 
     <Fact>
+    Public Sub TheTreeSelectsTheNodeOfThePaneThatOpensAndRenamesAMenusOwnNode()
+        Using ed As New EditorHarness
+            ed.AddMenu({"Second"})
+            Dim menu As frmMenu = OpenMenu(ed)
+            Dim tree As TreeView = CType(ed.Field("mTreeView"), frmTree).TreeView1
+            ' A sibling chosen in the menu pane's combo, which has the focus, then renamed.
+            menu.cmbMenuName.Focus()
+            menu.cmbMenuName.SelectedIndex = menu.cmbMenuName.Items.IndexOf("Second")
+            Application.DoEvents()
+            menu.cmbMenuName.Text = "Renamed"
+            EditorHarness.Member(menu, "menuNameComboBox_Validating", menu.cmbMenuName, New ComponentModel.CancelEventArgs)
+            Assert.Equal({"Renamed", "Summary"}, tree.Nodes.Find("3", False)(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t))
+            EditorHarness.Row(menu, "Sort", True)
+            Dim icon As frmIcon = ed.Current
+            icon.btnResult.PerformClick()
+            Dim command As frmCommand = ed.Current
+            EditorHarness.Row(command, "sorted", True)
+            Assert.Equal(command.TreeKey & "\sorted", tree.SelectedNode.Name)
+            ' So a click on the command's node goes back to the command pane.
+            tree.SelectedNode = tree.Nodes.Find(command.TreeKey, True)(0)
+            Application.DoEvents()
+            Assert.Same(command, ed.Current)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AScriptIconsParameterCommandListsTheParametersOfItsDefinition()
+        Using ed As New EditorHarness
+            Dim group As frmMenuGroup = ed.Field("mMenuGroupForm")
+            group.cmbMenuGroup.SelectedIndex = 3
+            Application.DoEvents()
+            ed.AddMenu()
+            EditorHarness.Row(group, "Score", True)
+            EditorHarness.Row(ed.Current, "Score", True)
+            CType(ed.Current, frmIcon).btnParam.PerformClick()
+            Dim command As frmCommand = ed.Current
+            For Each name In {"title", "top", "ratio"}
+                Assert.NotNull(EditorHarness.Row(command, name))
+            Next
+            ' With the type and default that the helper computed from each line, and saving keeps them.
+            Dim expected() As String = {"string Top regions", "integer 5", "float 0.25"}
+            Dim params As clsCommandProxy = CType(ed.Field("mSerializer"), clsSerializer).GetMement(command.TreeKey)
+            Assert.Equal(expected, params.ContentNameList.Cast(Of String).Select(Function(n) CType(params.ContentTable(n), clsParam).FieldDataType & " " & CType(params.ContentTable(n), clsParam).FieldDefault))
+            ed.Main.saveToolStripMenuItem.PerformClick()
+            Dim saved As New Xml.XmlDocument
+            saved.Load(IO.Path.Combine(ed.Root, "vdmNode4.__result.for.vmxifo"))
+            Assert.Equal(expected, saved.SelectNodes("//clsParam").Cast(Of Xml.XmlNode).Select(Function(x) x("FieldDataType").InnerText & " " & x("FieldDefault").InnerText))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TickingAConfiguredVariableMarksItsCommandIconMenuAndGroup()
         Using ed As New EditorHarness
             Dim icon As frmIcon = OpenSortIcon(ed)
@@ -179,17 +245,31 @@ Public Class NavigationTests
     End Sub
 
     <Fact>
-    Public Sub RenamingAMenuFromItsPaneOrTheTreeReachesTheSerializer()
+    Public Sub RenamingAMenuFromItsPaneOrTheTreeFreesTheOldNameAndRefusesATakenOne()
         Using ed As New EditorHarness
             Dim menu As frmMenu = OpenMenu(ed)
             menu.cmbMenuName.Text = "Renamed"
             EditorHarness.Member(menu, "menuNameComboBox_Validating", menu.cmbMenuName, New ComponentModel.CancelEventArgs)
             Assert.Equal({"Renamed"}, MenuNames(ed))
-            Dim tree As frmTree = ed.Field("mTreeView")
-            Dim node As TreeNode = tree.TreeView1.Nodes.Find(menu.TreeKey, True)(0)
-            tree.TreeView1.SelectedNode = node
-            EditorHarness.Member(tree, "AfterLabelEdit", tree.TreeView1, New NodeLabelEditEventArgs(node, "FromTree"))
-            Assert.Equal({"FromTree"}, MenuNames(ed))
+            ' The new name is taken and the old one free, for every group.
+            Assert.Contains("すでに使用されています", ed.AddMenu({"Renamed", "Summary"})(0))
+            Dim tree As TreeView = CType(ed.Field("mTreeView"), frmTree).TreeView1
+            Dim node As TreeNode = tree.Nodes.Find(menu.TreeKey, True)(0)
+            tree.SelectedNode = node
+            ' A label edit as a user types it, in the tree's edit box.
+            Dim edit = Sub(text As String)
+                           node.BeginEdit()
+                           tree.Controls.OfType(Of TextBox)().First().Text = text
+                           node.EndEdit(False)
+                           Application.DoEvents()
+                       End Sub
+            edit("FromTree")
+            Assert.Equal({"FromTree", "Summary"}, MenuNames(ed))
+            ' A sibling's name is refused with the registry's message, and the editor stays open.
+            Assert.Contains("Summaryはすでに使用されています", EditorHarness.OnDialog(Sub() edit("Summary"), EditorHarness.Click("OK")))
+            Assert.Equal({"FromTree", "Summary"}, MenuNames(ed))
+            Assert.Equal("FromTree", node.Text)
+            Assert.True(ed.Main.Visible)
         End Using
     End Sub
 End Class

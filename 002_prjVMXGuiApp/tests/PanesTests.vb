@@ -138,7 +138,7 @@ Public Class PanesTests
             Assert.False(CType(f.GetMement(m), clsImport).IsValidConfigure)
             f.radioAnotherIcon.Checked = True
             f.radioThisPrj.Checked = True
-            Assert.Equal({"Sales", "Sort", "Summary"}, CType(f.cmbIconName.DataSource, clsDataSource()).Select(Function(d) d.Display).ToArray())
+            Assert.Equal({"Sales", "Sort", "Summary", "Score"}, CType(f.cmbIconName.DataSource, clsDataSource()).Select(Function(d) d.Display).ToArray())
             SetSelectedValue(f.cmbIconName, "2", True)
             Assert.Equal("sorted", GetSelectedValue(f.cmbVarName))
             f.GetMement(m)
@@ -220,7 +220,10 @@ Public Class PanesTests
         mSerializer.GetMement(Menu & "2\PARAM")
         Using f As New frmParam
             f.SetMement(Proxy(Menu & "2\PARAM\order"))
+            SetSelectedValue(f.cmbDataType, "boolean", True)
             SetSelectedValue(f.cmbDataType, "integer", True)
+            ' The default sources that boolean turns off come back for a number.
+            Assert.True(f.rdoDefaultIcon.Enabled AndAlso f.rdoDefaultServerFile.Enabled)
             f.chkMax.Checked = True
             f.txtMax.Text = "ten"
             Assert.Equal("数値を入力してください", f.errProvider.GetError(f.txtMax))

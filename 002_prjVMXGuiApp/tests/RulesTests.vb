@@ -19,6 +19,9 @@ Public Class RulesTests
         Assert.Null(a.Validate("Sales2", "Sales"))
         Assert.Null(b.Validate("Sales"))
         Assert.True(b.Check("Sales2"))
+        ' A refused rename keeps the old name held.
+        Assert.NotNull(a.Validate("Sales", "Sales2"))
+        Assert.NotNull(b.Validate("Sales2"))
     End Sub
 
     <Fact>

@@ -16,7 +16,7 @@ Public Class StartUpTests
         Dim root As String = SampleRoot()
         Dim nodes As New clsVdmNodeIfoCollection(root)
         Assert.Null(nodes.errorMessage)
-        Assert.Equal(New Integer() {1, 2, 3}, nodes.Keys)
+        Assert.Equal(New Integer() {1, 2, 3, 4}, nodes.Keys)
         Dim sales As clsVdmNodeIfo = nodes.GetNodeByKey(1)
         Dim sort As clsVdmNodeIfo = nodes.GetNodeByKey(2)
         Dim summary As clsVdmNodeIfo = nodes.GetNodeByKey(3)
@@ -24,8 +24,8 @@ Public Class StartUpTests
         Assert.Equal(New Object() {"sales"}, sort.ParentVars.ToArray())
         Assert.Equal(New Object() {"sorted"}, sort.ChildVars.ToArray())
         Assert.Same(sales, sort.ParentNodeTable("sales"))
-        ' A node enumerates its own route, so nodes are compared by reference, not by Assert.Equal.
-        Assert.Same(summary, Assert.Single(sort.ChildNodes))
+        ' A node enumerates its own route, so nodes are compared by key, not by Assert.Equal.
+        Assert.Equal(New Integer() {3, 4}, sort.ChildNodes.Cast(Of clsVdmNodeIfo).Select(Function(n) n.Key))
         Assert.Empty(sales.ParentNodes)
         ' The route that LightUpRoute colours: the node itself, then its ancestors.
         Assert.Equal(New Integer() {3, 2, 1}, summary.Cast(Of clsVdmNodeIfo).Select(Function(n) n.Key))

@@ -20,17 +20,22 @@ Public Class SampleHost
         End Property
     End Class
 
-    ''' <summary>Sales -> Sort -> Summary. Sort has the parameters that SelectionCandidateData lists for sort.</summary>
+    ''' <summary>
+    ''' Sales -> Sort -> Summary, and Sort -> Score. Sort has the parameters that SelectionCandidateData
+    ''' lists for sort; Score is a script icon, whose parameters are the "name = default" lines of its 定義 block.
+    ''' </summary>
     Public Shared ReadOnly Icons() As Icon = {
         New Icon(1, "Sales", "readTable", "", "sales", "data_file=sales.csv"),
         New Icon(2, "Sort", "sort", "sales", "sorted", "order=desc|column=amount"),
-        New Icon(3, "Summary", "aggregate", "sorted", "summary", "group=region")}
+        New Icon(3, "Summary", "aggregate", "sorted", "summary", "group=region"),
+        New Icon(4, "Score", "pythonScript", "sorted", "scored", String.Join(vbCrLf, "定義=$$$start", "title = ""Top regions""", "top = 5", "ratio = 0.25", "$$$end"))}
 
     ''' <summary>Columns of each var, "name,type" with type 1 string, 2 integer, 3 real.</summary>
     Public Shared ReadOnly Columns As New Dictionary(Of String, String()) From {
         {"sales", {"region,1", "month,1", "amount,2"}},
         {"sorted", {"region,1", "month,1", "amount,2"}},
-        {"summary", {"region,1", "total,3"}}}
+        {"summary", {"region,1", "total,3"}},
+        {"scored", {"region,1", "score,3"}}}
 
     Public ReadOnly RootPath As String
 
