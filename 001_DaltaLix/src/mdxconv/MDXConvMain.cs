@@ -11,8 +11,9 @@ namespace mdxconv
     class MDXConvMain
     {
         /// <summary>
-        /// Returns 0 after a run, even when a query throws, and 1 or 2 only for bad arguments or
-        /// missing input files.
+        /// Returns 0 after a run, even when a query fails; 1 for bad arguments or a missing or
+        /// unreadable connection file, 2 for a missing query file, and 3 when the run throws,
+        /// e.g. when an output file can't be opened.
         /// </summary>
         static int Main(string[] args)
         {
@@ -172,7 +173,15 @@ namespace mdxconv
 
             Hashtable cht = new Hashtable();
             ParamLoader lp = new ParamLoader();
-            lp.LoadParam(sc, cht);
+            try
+            {
+                lp.LoadParam(sc, cht);
+            }
+            catch (Exception)
+            {
+                System.Console.Out.WriteLine("can't open: " + sc);
+                return 1;
+            }
             string mdx_dsn = (string)cht["MDXDSN"];// provider=mssql
             string dsn = (string)cht["DSN"];// ole db
 
@@ -280,6 +289,7 @@ namespace mdxconv
             {
                 Debug.WriteLine(e.StackTrace.ToString());
                 if (debug) System.Console.Out.WriteLine(e.StackTrace.ToString());
+                return 3;
             }
             finally
             {

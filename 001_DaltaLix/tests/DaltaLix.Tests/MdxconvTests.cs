@@ -136,6 +136,12 @@ namespace DaltaLix.Tests
             }
         }
 
+        [Fact]
+        public void OutputFileThatCannotBeOpened_EndsWith3()
+        {
+            Assert.Equal(3, Run("-c", conn, "-m", Sample("mdx.txt"), "-o", Out("none/o.json"), "-H", Out("h.json")));
+        }
+
         [Theory]
         [InlineData("MDX", "catalog")]
         [InlineData("MDX", "cube.json")]

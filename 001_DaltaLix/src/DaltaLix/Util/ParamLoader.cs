@@ -96,6 +96,7 @@ namespace DaltaLix.Util
             catch (Exception e)
             {
                 Debug.WriteLine(e.StackTrace.ToString());
+                throw;
             }
             finally
             {
@@ -230,6 +231,7 @@ namespace DaltaLix.Util
             catch (Exception e)
             {
                 Debug.WriteLine(e.StackTrace.ToString());
+                return null;
             }
             finally
             {
@@ -284,11 +286,10 @@ namespace DaltaLix.Util
                 }
                 if (ismatch) ansa.Add(currento);
             }
-            // On an empty oa currento is still null here, so an empty input gives null rather than
-            // an empty array. Otherwise the element type comes from the last element, not from the
-            // first match.
-            if (currento == null) return null;
-            Type t = currento.GetType();
+            // An empty oa gives null rather than an empty array. Otherwise the result has oa's own
+            // element type.
+            if (m == 0) return null;
+            Type t = oa.GetType().GetElementType();
 
             return (Array)ansa.ToArray(t);
         }
