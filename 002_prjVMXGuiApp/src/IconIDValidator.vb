@@ -16,11 +16,13 @@ Public Class IconIDValidator
 		Dim oldSignature As String
 
 		' The old ID is released only when this signature owns it, so another signature's entry
-		' stays.
+		' stays. A refused new ID gives it back below.
+		Dim released As Boolean = False
 		If oldIconID IsNot Nothing AndAlso IconIDToSignature.ContainsKey(oldIconID) Then
 			oldSignature = CStr(IconIDToSignature(oldIconID))
 			If signature = oldSignature Then
 				IconIDToSignature.Remove(oldIconID)
+				released = True
 			End If
 		End If
 
@@ -41,6 +43,7 @@ Public Class IconIDValidator
 		Else
 			result = True
 		End If
+		If Not result AndAlso released Then IconIDToSignature.Add(oldIconID, signature)
 		Return result
 	End Function
 

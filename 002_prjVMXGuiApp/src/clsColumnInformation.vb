@@ -147,8 +147,10 @@ Public Class clsExternalProjectColumnInformation
 			argStr = buildArgs(args)
 			Log("Launch:" + cli + " " + argStr)
 			Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(cli, argStr)
-			' This waits at most 100 seconds, then reads whatever output exists.
-			p.WaitForExit(100000)
+			' This waits at most 100 seconds, stops a tool that is still running, then reads whatever
+			' output exists.
+			If Not p.WaitForExit(100000) Then p.Kill()
+			p.Dispose()
 
 			If My.Computer.FileSystem.FileExists(tmpOutputPath) Then
 				Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(tmpOutputPath, System.Text.Encoding.Default)
@@ -182,6 +184,7 @@ Public Class clsExternalProjectColumnInformation
 
 
 				My.Computer.FileSystem.DeleteFile(tmpOutputPath)
+				IsReady = True
 			End If
 		End If
 

@@ -95,7 +95,9 @@ Public Class clsGV2Runner
 			cmd.Add(ifoPath)
 		End If
 		cmd.Add("-l")
-		' Each Build creates a new empty temp file for the viewer to fill.
+		' Each Build creates a new empty temp file for the viewer to fill, after deleting the one an
+		' earlier Build made.
+		CleanUp()
 		mLockFilePath = System.IO.Path.GetTempFileName()
 
 		cmd.Add(mLockFilePath)
@@ -129,7 +131,7 @@ Public Class clsGV2Runner
 
 	Public Function Runnable() As Boolean
 		mCmd = Nothing
-		' This rebuilds on every call, which replaces mLockFilePath.
+		' This rebuilds on every call, which replaces mLockFilePath and deletes the earlier file.
 		Build()
 		If mCmd Is Nothing Then
 			Runnable = False
@@ -150,8 +152,8 @@ Public Class clsGV2Runner
 		Dim argWithSpc As String
 		Dim buf As String = ""
 
-		' Index 0 is the executable path and is passed unquoted. Arguments containing spaces are
-		' wrapped in quotes.
+		' Index 0 is the executable path and is always wrapped in quotes. Arguments containing spaces
+		' are wrapped in quotes.
 		For i As Integer = 1 To mCmd.Count - 1
 			arg = mCmd(i)
 			If i > 1 Then
@@ -166,7 +168,7 @@ Public Class clsGV2Runner
 			End If
 		Next
 		modUtilForForm.Log("Launch:" + mCmd(0) + " " + buf)
-		Shell(mCmd(0) + " " + buf, AppWinStyle.NormalFocus)
+		Shell("""" + mCmd(0) + """ " + buf, AppWinStyle.NormalFocus)
 		' Shell returns at once, and the viewer's process id comes from the lock file.
 		Dim LockFilePath As String = Me.readLockFile(mLockFilePath)
 		If Not LockFilePath Is Nothing Then

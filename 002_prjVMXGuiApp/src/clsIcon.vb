@@ -71,8 +71,8 @@ Public Class clsIcon
 
 
 	''' <summary>
-	''' Key "2\4\5" gives "vdmNode2.module\vdmNode4.module\vdmNode2\4\5.__result.for.vmxifo". The
-	''' last part uses the whole key. A Key of Nothing returns Nothing.
+	''' Key "2\4\5" gives "vdmNode2.module\vdmNode4.module\vdmNode5.__result.for.vmxifo". A Key of
+	''' Nothing returns Nothing.
 	''' </summary>
 	Public Function GetBaseIfoFileName() As String
 		Dim baseFileName As String = Nothing
@@ -84,7 +84,7 @@ Public Class clsIcon
 				If Not i = strs.Length - 1 Then
 					files.Add("vdmNode" & strs(i) & ".module")
 				Else
-					files.Add("vdmNode" & Me.Key & ".__result.for.vmxifo")
+					files.Add("vdmNode" & strs(i) & ".__result.for.vmxifo")
 				End If
 			Next i
 			baseFileName = Join(files.ToArray, "\")

@@ -105,8 +105,8 @@ Public Class clsResult
                     Me.Table.ColWidthList.Add("")
                     ' Stores the type code as text, for example 2 becomes "2".
                     Me.Table.TypeList.Add(CType(colType, String))
-                    ' For a type code other than 1, 2 or 3, nothing is added to FormatList or
-                    ' AlignList. Those lists then fall out of step with ColNameList.
+                    ' A type code other than 1, 2 or 3 is shown as text, so FormatList and
+                    ' AlignList stay in step with ColNameList.
                     Select Case colType
                         Case 1 'character
                             Me.Table.FormatList.Add("%s")
@@ -117,6 +117,9 @@ Public Class clsResult
                         Case 3 'real
                             Me.Table.FormatList.Add("%f")
                             Me.Table.AlignList.Add("right")
+                        Case Else
+                            Me.Table.FormatList.Add("%s")
+                            Me.Table.AlignList.Add("left")
                     End Select
                 Next
                 result = 0

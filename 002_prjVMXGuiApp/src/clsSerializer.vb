@@ -121,9 +121,10 @@ Public Class clsSerializer
                     Next
                     filenameToIcon.Add(filepath, icon)
                 End Using
-            Catch ex As InvalidOperationException
-                ' XmlSerializer reports content it cannot map as InvalidOperationException. Such a
-                ' file is deleted, so it is not read again on the next load.
+            Catch ex As Exception When TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is Xml.XmlException
+                ' XmlSerializer reports content it cannot map as InvalidOperationException, and a file
+                ' that is not well-formed XML gives XmlException. Such a file is deleted, so it is not
+                ' read again on the next load.
                 My.Computer.FileSystem.DeleteFile(filepath)
             End Try
         Next
@@ -396,12 +397,15 @@ Public Class clsSerializer
                 Dim tmpNode As clsVdmNodeIfo = Nodes.GetNodeByKey(signatureToKey(targetIconSig))
                 ' Enumerating the target icon's node must yield this icon's node. If it does not,
                 ' the menu cannot show this icon and is removed.
-                For Each targetNode As clsVdmNodeIfo In tmpNode
-                    If CStr(targetNode.Key) = icon.Key Then
-                        found = True
-                        Exit For
-                    End If
-                Next
+                ' A target icon whose node no longer exists cannot be reached.
+                If Not tmpNode Is Nothing Then
+                    For Each targetNode As clsVdmNodeIfo In tmpNode
+                        If CStr(targetNode.Key) = icon.Key Then
+                            found = True
+                            Exit For
+                        End If
+                    Next
+                End If
                 If Not found Then
                     Log("Cannot reach to goal. Remove menu " & menu.Signature & " for icon " & icon.Key & "/" & icon.Signature)
                     icon.MenuList.RemoveAt(i)
@@ -632,6 +636,7 @@ Public Class clsSerializer
         Next
 
         Dim vmxGUIConfigExeFilePath As String = GetVAPRootDir() & "\VMXGUIConfig.exe"
+        Dim exported As Boolean = True
         If My.Computer.FileSystem.FileExists(vmxGUIConfigExeFilePath) = True Then
             Dim args As ArrayList
             Dim argStr As String = Nothing
@@ -649,8 +654,9 @@ Public Class clsSerializer
             Log("Launch:" & vmxGUIConfigExeFilePath & " " & argStr)
             vmxGuiProc = Process.Start(vmxGUIConfigExeFilePath, argStr)
             ' Waits at most 100000 ms (100 s). On timeout the method continues and the exporter
-            ' keeps running.
-            vmxGuiProc.WaitForExit(100000)
+            ' keeps running; a timeout or a non-zero exit code counts as a failed export.
+            exported = vmxGuiProc.WaitForExit(100000) AndAlso vmxGuiProc.ExitCode = 0
+            vmxGuiProc.Dispose()
         Else
             ' Warns that the exporter is missing. The definition file check below still runs
             ' afterwards.
@@ -659,9 +665,9 @@ Public Class clsSerializer
 
         Dim definitionFilePath As String = dirOfFileName & "\" & "VMXGuiDefinition.txt"
 
-        ' Success is judged only by whether the definition file exists. The message points the
-        ' user to the exporter log.
-        If My.Computer.FileSystem.FileExists(definitionFilePath) = False Then
+        ' Success is judged by the exporter's exit and by whether the definition file exists. The
+        ' message points the user to the exporter log.
+        If exported = False OrElse My.Computer.FileSystem.FileExists(definitionFilePath) = False Then
             Dim message As String
 
             message = "設定ファイルの出力に失敗しました。"
@@ -922,6 +928,7 @@ Public Class clsSerializer
                         Log("Launch:" & vmxGUIConfigExeFilePath & " " & argStr)
                         vmxGuiProc = Process.Start(vmxGUIConfigExeFilePath, argStr)
                         vmxGuiProc.WaitForExit(100000)
+                        vmxGuiProc.Dispose()
 
 
                         If My.Computer.FileSystem.FileExists(tempFilePath) = True Then
@@ -942,12 +949,12 @@ Public Class clsSerializer
                                 While Not fileCsv.EndOfData
                                     Try
                                         currLine = fileCsv.ReadFields()
-                                        currName = currLine(0)
-                                        dataType = currLine(1)
-                                        defaultValue = currLine(2)
 
                                         ' Only rows with exactly three fields are used.
                                         If currLine.Length = 3 Then
+                                            currName = currLine(0)
+                                            dataType = currLine(1)
+                                            defaultValue = currLine(2)
                                             ' A name already present is re-registered with AddName
                                             ' instead of getting a new param.
                                             If commandProxy.ContentTable.ContainsKey(currName) = False Then

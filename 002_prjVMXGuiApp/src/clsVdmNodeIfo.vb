@@ -154,7 +154,7 @@ Public Class clsVdmNodeIfo
 		If ifoBaseDir IsNot Nothing AndAlso mIfoFileName IsNot Nothing Then
 			mIfoPath = My.Computer.FileSystem.CombinePath(ifoBaseDir, mIfoFileName)
 			mVMXIfoPath = My.Computer.FileSystem.CombinePath(ifoBaseDir,
-			  "vdmNode" & key & ".__result.for.vmxifo")
+			  "vdmNode" & fieldsKey(0) & ".__result.for.vmxifo")
 			If My.Computer.FileSystem.FileExists(mVMXIfoPath) Then
 				Dim ifo As clsIcon
 				Dim serializer As New XmlSerializer(GetType(clsIcon))

@@ -255,11 +255,11 @@ Public Class clsVdmNodeIfoCollection
 						If dstNode Is Nothing Then Exit Try
 
 						' A name missing from ChildVars but carrying a number n maps to
-						' ChildVars(n-1), provided Count exceeds n. For example, "table_2" with
+						' ChildVars(n-1), provided Count is at least n. For example, "table_2" with
 						' {a,b,c} resolves to "b".
 						n = extractNumber(srcTablePath)
 						Dim srcTableNameTmp As String
-						If srcNode.ChildVars.Contains(srcTablePath) = False AndAlso n > 0 AndAlso srcNode.ChildVars.Count > n Then
+						If srcNode.ChildVars.Contains(srcTablePath) = False AndAlso n > 0 AndAlso srcNode.ChildVars.Count >= n Then
 							srcTableNameTmp = srcNode.ChildVars(n - 1)
 						Else
 							srcTableNameTmp = srcTablePath
@@ -276,7 +276,7 @@ Public Class clsVdmNodeIfoCollection
 						n = extractNumber(dstTablePath)
 
 						Dim dstTableNameTmp As String
-						If dstNode.ParentVars.Contains(dstTablePath) = False AndAlso n > 0 AndAlso dstNode.ParentVars.Count > n Then
+						If dstNode.ParentVars.Contains(dstTablePath) = False AndAlso n > 0 AndAlso dstNode.ParentVars.Count >= n Then
 							dstTableNameTmp = dstNode.ParentVars(n - 1)
 						Else
 							dstTableNameTmp = dstTablePath
@@ -415,6 +415,8 @@ Public Class clsVdmNodeIterator
 	Public Sub Reset() Implements System.Collections.IEnumerator.Reset
 		mCurrent = mRoot
 		mStop.Clear()
+		mQueue.Clear()
+		mQueue.Enqueue(mRoot)
 		Return
 	End Sub
 End Class

@@ -107,8 +107,12 @@ Public Class frmMain
             End If
 
             mCurrentForm = Nothing
-            ' A reload (初期化) replaces the panes, so the old ones' errors no longer count.
-            detachPaneErrors()
+            ' A reload (初期化) replaces the panes, so the old ones are disposed and their errors no
+            ' longer count.
+            If mParamForm IsNot Nothing Then
+                disposeChildForms()
+                mTreeView.Dispose()
+            End If
 
             mNodes = New clsVdmNodeIfoCollection(ProjectRoot)
 

@@ -109,7 +109,7 @@ Module modUtilForForm
             Dim root As String = rootServerKeys(j)
             Dim vapPath As String = ReadRegistory(root, "ROOTDIR")
             If (vapPath IsNot Nothing) AndAlso _
-               (Not VAPRegRoot = vapPath) Then
+               (Not VAPRoot = vapPath) Then
                 'VAPSと認識するために、VAPのレジストリから取得するディレクトリがVAPKeyと異なること
                 'なぜかというとUNIFY=ONじゃない事を確認するため
                 VAPServerRegRoot = root

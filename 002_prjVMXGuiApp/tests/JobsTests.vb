@@ -129,10 +129,35 @@ Public Class JobsTests
     Public Sub ASettingsFileThatFailsToLoadIsDeleted()
         Dim root As String = Path.Combine(Path.GetTempPath(), "vmxedit-" & Guid.NewGuid().ToString("N"))
         Dim bad As String = Path.Combine(root, "vdmNode9.__result.for.vmxifo")
+        Dim truncated As String = Path.Combine(root, "vdmNode8.__result.for.vmxifo")
         Directory.CreateDirectory(root)
         File.WriteAllText(bad, "<menu/>")
-        Using ed As New EditorHarness(root)
+        File.WriteAllText(truncated, "<clsIcon><Key>8")
+        ' The editor opens with no message or error dialog.
+        Dim ed As EditorHarness = Nothing
+        Assert.Null(EditorHarness.OnDialog(Sub() ed = New EditorHarness(root), Sub(f) f.Close()))
+        Using ed
             Assert.False(File.Exists(bad))
+            Assert.False(File.Exists(truncated))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnIconWhoseNodeIsGoneLosesItsMenusAndTheRestLoads()
+        Dim root As String
+        Using ed As New EditorHarness
+            root = ed.Root
+            ed.AddMenu()
+            CType(ed.Field("mSerializer"), clsSerializer).Dump()
+        End Using
+        ' Summary's file, with the menu that targets it, now names a node the flow does not have.
+        File.Move(Path.Combine(root, AllSaved(2)), Path.Combine(root, "vdmNode9.__result.for.vmxifo"))
+        Dim ed2 As EditorHarness = Nothing
+        Assert.Null(EditorHarness.OnDialog(Sub() ed2 = New EditorHarness(root), Sub(f) f.Close()))
+        Using ed2
+            Dim icons As IEnumerable(Of clsIcon) = CType(ed2.Field("mSerializer"), clsSerializer).IconList.Cast(Of clsIcon)
+            Assert.Contains("9", icons.Select(Function(i) i.Key))
+            Assert.All(icons, Sub(i) Assert.Empty(i.MenuList))
         End Using
     End Sub
 

@@ -35,6 +35,51 @@ Public Class RulesTests
         ' Another signature's old alias is not released.
         Assert.Null(b.Validate("Sales2", "Sales"))
         Assert.True(a.Check("Sales"))
+        ' A refused rename keeps the old alias held.
+        Assert.NotNull(b.Validate("Sales", "Sales2"))
+        Assert.NotNull(a.Validate("Sales2"))
+    End Sub
+
+    Private Class FixedColumns
+        Inherits clsColumnInformation
+        Public Overrides Sub load()
+            ColNames = New ArrayList From {"day", "total"}
+            ColTypes = New ArrayList From {4, 3}
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub AResultColumnOfAnotherTypeIsShownAsTextAndKeepsTheListsInStep()
+        Dim r As New clsResult With {.ColInformation = New FixedColumns}
+        Assert.Equal(0, r.LoadColumnInformation())
+        Assert.Equal(New Object() {"%s", "%f"}, r.Table.FormatList.ToArray())
+        Assert.Equal(New Object() {"left", "right"}, r.Table.AlignList.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ExternalColumnInformationRunsTheHelperOnce()
+        initApp()
+        Dim data As String = Path.GetTempFileName()
+        File.WriteAllLines(data, {"region,amount", "East,10"})
+        Dim ci As New clsExternalProjectColumnInformation(Path.GetTempPath(), Nothing, Nothing, data)
+        ci.load()
+        ci.load()
+        Assert.Equal(New Object() {"region", "amount"}, ci.ColNames.ToArray())
+        Assert.Equal(New Object() {1, 2}, ci.ColTypes.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AServerProductKeepsItsOwnRootBesideTheDesktopOne()
+        Const serverKey As String = "SOFTWARE\MivaRen.\Visual Analytics Platform Server\INFO"
+        Dim server As String = Path.Combine(Path.GetTempPath(), "vaps")
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey(serverKey).SetValue("ROOTDIR", server)
+        Try
+            initApp()
+            Assert.Equal(server, GetVAPServerRootDir())
+        Finally
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(serverKey)
+            VAPServerRoot = ""
+        End Try
     End Sub
 
     Private Class Echo

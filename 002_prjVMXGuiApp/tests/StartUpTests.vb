@@ -44,4 +44,28 @@ Public Class StartUpTests
         Assert.Equal("static", order.CandidateType)
         Directory.Delete(root, True)
     End Sub
+
+    <Fact>
+    Public Sub ANumberedTableNameResolvesToTheVarOfThatNumberUpToTheLast()
+        Dim root As String = SampleRoot()
+        File.WriteAllLines(Path.Combine(root, "ListOfIconLinkInfo.txt"), {"srcNode,srcTable,dstNode,dstTable", "1,result1,2,result1"})
+        Dim nodes As New clsVdmNodeIfoCollection(root)
+        Assert.True(nodes.GetNodeByKey(1).ChildNodeTable.ContainsKey("sales"))
+        Assert.True(nodes.GetNodeByKey(2).ParentNodeTable.ContainsKey("sales"))
+        Directory.Delete(root, True)
+    End Sub
+
+    <Fact>
+    Public Sub ANestedKeyNamesEachLevelsOwnSettingsFile()
+        Dim root As String = SampleRoot()
+        Dim icon As New clsIcon With {.Key = "5\3", .AliasName = "Alias5", .Signature = "sig5"}
+        Assert.Equal("vdmNode5.module\vdmNode3.__result.for.vmxifo", icon.GetBaseIfoFileName())
+        Using fs As New FileStream(Path.Combine(root, "vdmNode5.__result.for.vmxifo"), FileMode.Create)
+            Call New Xml.Serialization.XmlSerializer(GetType(clsIcon)).Serialize(fs, icon)
+        End Using
+        Dim node As New clsVdmNodeIfo("Outer\Inner", "5\3", "vdmNode5.ifo\vdmNode3.ifo", root)
+        Assert.Equal("Alias5", node.AliasName)
+        Assert.Equal("sig5", node.Signature)
+        Directory.Delete(root, True)
+    End Sub
 End Class
