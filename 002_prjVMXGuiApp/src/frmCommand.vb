@@ -90,6 +90,8 @@ Public Class frmCommand
 
     Private Sub ClearVariableRow()
         mPanel.ClearTableBody()
+        ' The selected row went with the rows.
+        mSelectedRow = -1
     End Sub
 
     Private Sub AddVariableRow(ByVal name As String)

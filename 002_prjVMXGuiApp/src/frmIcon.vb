@@ -100,6 +100,7 @@ Public Class frmIcon
 
         If m Is Nothing Then
             m = New clsIconProxy
+            m.Signature = mIconSignature
         End If
         m.Break = Me.chkBreak.Checked
         ' The alias change is announced only when the text differs, with the tree name, tree key

@@ -200,9 +200,9 @@ Public Class frmMenu
     Public Sub RemoveMenu(ByVal label As String)
         mMenuNameToSignature.Remove(label)
         cmbMenuName.Items.Remove(label)
-        ' With no items left, setting SelectedIndex 0 throws. Notify mode stays on here, so
+        ' With no items left nothing is selected. Notify mode stays on here, so
         ' SelectedIndexChanged sends OPEN_MENU_FORM.
-        If cmbMenuName.SelectedIndex <> 0 Then
+        If cmbMenuName.SelectedIndex <> 0 AndAlso cmbMenuName.Items.Count > 0 Then
             cmbMenuName.SelectedIndex = 0
             cmbMenuName.Text = cmbMenuName.Items(cmbMenuName.SelectedIndex)
         End If
@@ -453,6 +453,8 @@ Public Class frmMenu
     End Sub
 
     Private Sub menuNameComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbMenuName.SelectedIndexChanged
+        ' Removing the selected menu leaves nothing selected, and mLastIndex keeps the last one.
+        If cmbMenuName.SelectedIndex < 0 Then Return
         ' Recorded before the path check, so mLastIndex tracks the selection even when no path is
         ' set.
         mLastIndex = cmbMenuName.SelectedIndex
@@ -471,9 +473,9 @@ Public Class frmMenu
         names(names.Length - 1) = name
         Array.Copy(mLastKeys, keys, mLastKeys.Length)
         keys(keys.Length - 1) = key
-        ' Only the last key segment is updated in place. mLastNames keeps the old last name, so
-        ' TreeKey and TreeName can end in different menus after this.
+        ' The last segments are updated in place, so TreeKey and TreeName name the chosen menu.
         mLastKeys(mLastKeys.Length - 1) = mMenuNameToSignature.Item(name)
+        mLastNames(mLastNames.Length - 1) = name
         observable.Notify(NotifyCmd.OPEN_MENU_FORM, Join(names, "\"), Join(keys, "\"), TreeKey)
     End Sub
 

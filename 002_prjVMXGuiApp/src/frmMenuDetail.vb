@@ -141,7 +141,7 @@ Public Class frmMenuDetail
                 ' Text that cannot be converted falls back to 2. CInt rounds decimals to even, so
                 ' "2.5" gives 2 and "3.5" gives 4.
                 mementObject.LayoutGridX = CInt(txtGridSize.Text)
-            Catch exp As System.InvalidCastException
+            Catch exp As Exception
                 mementObject.LayoutGridX = 2
             End Try
             mementObject.LayoutGridY = 0

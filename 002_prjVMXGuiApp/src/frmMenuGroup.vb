@@ -480,7 +480,7 @@ Public Class frmMenuGroup
             menuProxy = Nothing
             For Each sigMenuProxy In menugrpProxy.MenuList
                 ' Matches on the key stored in mMenuNameToKey, so a menu whose signature is not
-                ' yet in the list gets a new proxy.
+                ' yet in the list gets a new proxy with that signature.
                 If sigMenuProxy.Signature = sigEntry.Value Then
                     menuProxy = sigMenuProxy
                     Exit For
@@ -488,6 +488,7 @@ Public Class frmMenuGroup
             Next
             If menuProxy Is Nothing Then
                 menuProxy = New clsMenuProxy
+                menuProxy.Signature = CStr(sigEntry.Value)
                 menugrpProxy.MenuList.Add(menuProxy)
             End If
             menuProxy.Name = CStr(sigEntry.Key)
@@ -528,8 +529,8 @@ Public Class frmMenuGroup
         Try
 
             menuGrpProxy = DirectCast(mement, clsMenuGroupProxy)
-            Me.TreeName = menuGrpProxy.TreeName
-            Me.TreeKey = menuGrpProxy.TreeKey
+            Me.TreeName = menuGrpProxy?.TreeName
+            Me.TreeKey = menuGrpProxy?.TreeKey
             Me.mPanel.SuspendLayout()
             ' Clearing comes before any rows are added. Check boxes are only ever set to True
             ' below, so each row starts unchecked and is marked if any icon has a configured entry
@@ -537,7 +538,7 @@ Public Class frmMenuGroup
             Me.ClearMenu()
             Me.btnDeleteMenu.Enabled = False
 
-            Me.mIconName = menuGrpProxy.Name
+            Me.mIconName = menuGrpProxy?.Name
 
             ' Observers clear their own lists before they receive one ADD_MENU per menu.
             Me.observable.Notify(NotifyCmd.CLEAR_MENU, Me.TreeName, Me.TreeKey)

@@ -46,9 +46,10 @@ Partial Public Class frmParam : Inherits System.Windows.Forms.Form : Implements 
                         Else
                             cmbDefaultStatic.Text = "false"
                         End If
-                    Catch e As InvalidCastException
-                        ' Text that is not a number maps to "false" when empty or "false" in any
-                        ' letter case, and to "true" otherwise, so "abc" becomes "true".
+                    Catch e As Exception
+                        ' Text that is not a number, or one too large for an Integer, maps to
+                        ' "false" when empty or "false" in any letter case, and to "true"
+                        ' otherwise, so "abc" becomes "true".
                         Dim staticText As String = cmbDefaultStatic.Text
                         If staticText.Length = 0 OrElse staticText.ToLower() = "false" Then
                             cmbDefaultStatic.Text = "false"
@@ -381,11 +382,11 @@ Partial Public Class frmParam : Inherits System.Windows.Forms.Form : Implements 
         Dim selectedPath As String
         Dim selectedDir As String
         selectedPath = defaultPath
-        selectedDir = System.IO.Path.GetDirectoryName(defaultPath)
+        ' An empty path has no folder, so the dialog opens where it would by itself.
+        If defaultPath.Length > 0 Then selectedDir = System.IO.Path.GetDirectoryName(defaultPath)
         If My.Computer.FileSystem.DirectoryExists(selectedDir) Then
             dlgOpenFile.InitialDirectory = selectedDir
         End If
-        dlgOpenFile.InitialDirectory = System.IO.Path.GetDirectoryName(defaultPath)
         If dlgOpenFile.ShowDialog = DialogResult.OK Then
             selectedPath = dlgOpenFile.FileName
         End If

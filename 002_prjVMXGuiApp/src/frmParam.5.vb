@@ -227,6 +227,8 @@ Partial Public Class frmParam
             msg = "数値を入力してください"
         Catch ex As FormatException
             msg = "数値を入力してください"
+        Catch ex As OverflowException
+            msg = "数値を入力してください"
         End Try
 
         ' When called from TextChanged, e is Nothing. The marker is shown, but focus is only held

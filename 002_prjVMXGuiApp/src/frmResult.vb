@@ -253,7 +253,9 @@ Public Class frmResult
     '
     Private Sub LoadGraphSize(ByVal gv2 As clsGV2Runner, ByVal graph As clsGraph)
 
-        Dim lst As ArrayList = gv2.Ifo.GetGraphSize(mLastKeys(mLastKeys.Length - 1))
+        ' Without a runner there is no info file, so no image is listed.
+        Dim lst As New ArrayList
+        If gv2 IsNot Nothing Then lst = gv2.Ifo.GetGraphSize(mLastKeys(mLastKeys.Length - 1))
         Dim imageNameList As New ArrayList
         Dim imageWidthList As New ArrayList
         Dim imageHeightList As New ArrayList
@@ -355,10 +357,11 @@ Public Class frmResult
 
             idx = 0
 
-            ' Only rows whose name still appears in the info file are written back. Width and
-            ' height go through CInt, so those cells must hold numbers. The three lists are
-            ' cleared above, so they end up the same length as each other.
-            If imageNameList.Contains(grdGraphSize.Item(idx, i).Value) Then
+            ' Only rows whose name still appears in the info file, and whose width and height
+            ' are numbers, are written back; a row left out takes the file's sizes on the next
+            ' load. The three lists are cleared above, so they end up the same length.
+            If imageNameList.Contains(grdGraphSize.Item(idx, i).Value) AndAlso _
+                IsNumeric(grdGraphSize.Item(1, i).Value) AndAlso IsNumeric(grdGraphSize.Item(2, i).Value) Then
 
                 graph.ImageName.Add(CStr(grdGraphSize.Item(idx, i).Value))
                 idx += 1
@@ -538,20 +541,26 @@ Public Class frmResult
 
         For i As Integer = 0 To Me.grdTablePagerRows.Rows.Count - 1
 
-            If Me.grdTablePagerRows.Rows(i).IsNewRow = False Then
+            ' A row that is not a number is not saved, as with the graph sizes.
+            If Me.grdTablePagerRows.Rows(i).IsNewRow = False AndAlso IsNumeric(Me.grdTablePagerRows.Item(0, i).Value) Then
                 table.PagerItemList.Add(CInt(Me.grdTablePagerRows.Item(0, i).Value))
             End If
         Next
 
-        ' An explicit default wins. Otherwise the first pager row is used.
-        If mPagerItemDefault.Length > 0 Then
-            table.PagerItemDefault = CInt(mPagerItemDefault)
-        Else
-            '
-            ' デフォルト値の指定がない場合は先頭行
-            '
-            table.PagerItemDefault = CInt(Me.grdTablePagerRows.Item(0, 0).Value)
-        End If
+        ' An explicit default wins. Otherwise the first pager row is used. A default that is not
+        ' a number falls back to 0, as the row count does.
+        Try
+            If mPagerItemDefault.Length > 0 Then
+                table.PagerItemDefault = CInt(mPagerItemDefault)
+            Else
+                '
+                ' デフォルト値の指定がない場合は先頭行
+                '
+                table.PagerItemDefault = CInt(Me.grdTablePagerRows.Item(0, 0).Value)
+            End If
+        Catch ex As InvalidCastException
+            table.PagerItemDefault = 0
+        End Try
 
 
         '
@@ -577,7 +586,8 @@ Public Class frmResult
         graph.FromPath = chkFromPath.Checked
         graph.GraphType = modUtilForForm.GetSelectedValue(Me.cmbGraphType)
 
-        Call DumpGraphSize(Me.mGV2, graph)
+        ' Without a runner the saved sizes are kept as they are.
+        If Me.mGV2 IsNot Nothing Then Call DumpGraphSize(Me.mGV2, graph)
 
         ' "same" keeps one text and display mode on the result. "indivisual" keeps them on table
         ' and graph separately. SetMement treats any value other than "none" or "same" as

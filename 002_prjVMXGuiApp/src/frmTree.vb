@@ -213,10 +213,10 @@ Public Class frmTree
                             Next
                         End If
                     Next
+                    'メニュー詳細ノードを追加
+                    AddMenuDetailNode(menu_node)
+                    node.Expand()
                 End If
-                'メニュー詳細ノードを追加
-                AddMenuDetailNode(menu_node)
-                node.Expand()
 
             Case modUtilForForm.NotifyCmd.REGIST_DETAIL_NODE, _
                     modUtilForForm.NotifyCmd.REGIST_RESULT_NODE, _

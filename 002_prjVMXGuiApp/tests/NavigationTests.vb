@@ -76,6 +76,26 @@ Public Class NavigationTests
     End Sub
 
     <Fact>
+    Public Sub RemovingTheOnlyMenuFromTheMenuPaneEmptiesItsList()
+        Using ed As New EditorHarness
+            Dim menu As frmMenu = OpenMenu(ed)
+            menu.RemoveMenu("Summary")
+            Assert.Empty(menu.cmbMenuName.Items)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMenuRegisteredAgainOrUnderAnUnknownGroupAddsNoTreeNodes()
+        Using ed As New EditorHarness
+            ed.AddMenu()
+            Dim sig As String = CStr(CType(EditorHarness.Member(ed.Field("mMenuGroupForm"), "mMenuNameToKey"), Hashtable)("Summary"))
+            EditorHarness.Send(ed.Field("mSerializer"), NotifyCmd.INSTALL_MENU, "Summary", "3", "Summary", sig)
+            EditorHarness.Send(ed.Field("mSerializer"), NotifyCmd.INSTALL_MENU, "Other", "9", "Other", "sigO")
+            Assert.Single(TreeNode(ed, "Summary").Nodes.Cast(Of TreeNode).Where(Function(n) n.Text = "詳細設定"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OpeningAMenuAndItsDetailAndGoingBack()
         Using ed As New EditorHarness
             Dim menu As frmMenu = OpenMenu(ed)
@@ -140,6 +160,22 @@ Public Class NavigationTests
             Next
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ACommandPaneShowingAnotherCommandHasNoRowSelected()
+        Using ed As New EditorHarness
+            Dim icon As frmIcon = OpenSortIcon(ed)
+            icon.btnParam.PerformClick()
+            Dim command As frmCommand = ed.Current
+            EditorHarness.Row(command, "column")
+            EditorHarness.Send(command, NotifyCmd.OPEN_ICON_FORM, icon.TreeName, icon.TreeKey, "")
+            icon.btnResult.PerformClick()
+            ' The setting button's handler opens the selected variable's pane.
+            EditorHarness.Member(command, "settingButton_Click", Nothing, EventArgs.Empty)
+            Assert.Same(command, ed.Current)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub EachKindOfVariableOpensItsPaneFromTheCommandPaneAndTheTreeAndGoesBack()
         Using ed As New EditorHarness

@@ -42,6 +42,27 @@ Public Class PanesTests
     End Function
 
     <Fact>
+    Public Sub MenuGroupSavedTwiceKeepsOneProxyPerMenu()
+        Dim m As clsMenuGroupProxy = Proxy("3")
+        Using f As New frmMenuGroup
+            f.SetMement(m)
+            f.AddMenu("Second", "sigS")
+            f.GetMement(m)
+            f.GetMement(m)
+        End Using
+        Assert.Equal({"sigM", "sigS"}, m.MenuList.Cast(Of clsMenuProxy).Select(Function(p) p.Signature))
+    End Sub
+
+    <Fact>
+    Public Sub IconWithoutAProxyGivesItsOwnSignature()
+        Dim m As clsIconProxy = Proxy(Menu & "2")
+        Using f As New frmIcon
+            f.SetMement(m)
+            Assert.Equal(m.Signature, CType(f.GetMement(), clsIconProxy).Signature)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MenuDetailKeepsTitleLayoutPauseAndResultOrder()
         Dim m As clsMenuDetailProxy = Proxy(Menu & "__DETAIL__")
         CType(mSerializer.GetMement(Menu & "3\RESULT\summary"), clsResult).IsConfigured = True
@@ -69,6 +90,18 @@ Public Class PanesTests
             Assert.True(f.rdoShowParaWindowAlways.Checked)
             Assert.Equal("Sorted sales", f.grdOrder.Item(0, 1).Value)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub MenuDetailTakesTwoForAGridSizeTooLargeForAnInteger()
+        Dim m As clsMenuDetailProxy = Proxy(Menu & "__DETAIL__")
+        Using f As New frmMenuDetail
+            f.SetMement(m)
+            f.cmbGridDirection.SelectedIndex = 0
+            f.txtGridSize.Text = "99999999999"
+            f.GetMement(m)
+        End Using
+        Assert.Equal(2, m.LayoutGridX)
     End Sub
 
     <Fact>
@@ -112,6 +145,37 @@ Public Class PanesTests
             Assert.True(f.chkFromPath.Checked)
             Assert.False(f.chkTableView.Enabled)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResultLeavesOutSizesAndPagerRowsThatAreNotNumbers()
+        Dim m As clsResult = Proxy(Menu & "3\RESULT\summary")
+        Using f As New frmResult
+            f.SetMement(m)
+            Dim width As Object = f.grdGraphSize.Item(1, 0).Value
+            f.grdGraphSize.Item(1, 0).Value = ""
+            f.grdTablePagerRows.Item(0, 0).Value = "ten"
+            f.grdTablePagerRows.CurrentCell = f.grdTablePagerRows.Item(0, 0)
+            f.GetMement(m)
+            Assert.Empty(m.Graph.ImageName)
+            Assert.Equal({20, 50, 100}, m.Table.PagerItemList.Cast(Of Integer))
+            ' The size left out comes back from the info file.
+            f.SetMement(m)
+            Assert.Equal(width, f.grdGraphSize.Item(1, 0).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResultWithoutAGraphRunnerKeepsItsSavedSizes()
+        Dim m As clsResult = Proxy(Menu & "3\RESULT\summary")
+        m.GV2 = Nothing
+        m.Graph.ImageName.Add("sheet1") : m.Graph.ImageWidth.Add(640) : m.Graph.ImageHeight.Add(480)
+        Using f As New frmResult
+            f.SetMement(m)
+            Assert.Equal(0, f.grdGraphSize.Rows.Count)
+            f.GetMement(m)
+        End Using
+        Assert.Equal({640}, m.Graph.ImageWidth.Cast(Of Integer))
     End Sub
 
     <Fact>
@@ -216,6 +280,30 @@ Public Class PanesTests
     End Sub
 
     <Fact>
+    Public Sub ParamTurnsADefaultTooLargeForAnIntegerIntoTrue()
+        mSerializer.GetMement(Menu & "2\PARAM")
+        Using f As New frmParam
+            f.SetMement(Proxy(Menu & "2\PARAM\order"))
+            f.cmbDefaultStatic.Text = "99999999999"
+            SetSelectedValue(f.cmbDataType, "boolean", True)
+            Assert.Equal("true", f.cmbDefaultStatic.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ParamOpensTheFileDialogForAnEmptyServerPath()
+        mSerializer.GetMement(Menu & "2\PARAM")
+        Using f As New frmParam
+            f.SetMement(Proxy(Menu & "2\PARAM\order"))
+            f.Show()
+            f.tbParam.SelectedTab = f.tbDefault
+            f.rdoDefaultServerFile.Checked = True
+            Assert.NotNull(EditorHarness.OnDialog(AddressOf f.btnDefaultOpenFileDialog.PerformClick, EditorHarness.Click("Cancel")))
+            Assert.Equal("", f.txtDefaultServerFilePath.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ParamMarksLimitsThatAreNotNumbers()
         mSerializer.GetMement(Menu & "2\PARAM")
         Using f As New frmParam
@@ -233,6 +321,17 @@ Public Class PanesTests
             Assert.EndsWith("が大きいです", f.errProvider.GetError(f.txtMax))
             f.txtMax.Text = "10"
             Assert.Equal("", f.errProvider.GetError(f.txtMax))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ParamMarksALimitTooLargeForAnInteger()
+        mSerializer.GetMement(Menu & "2\PARAM")
+        Using f As New frmParam
+            f.SetMement(Proxy(Menu & "2\PARAM\order"))
+            f.chkMax.Checked = True
+            f.txtMax.Text = "99999999999"
+            Assert.Equal("数値を入力してください", f.errProvider.GetError(f.txtMax))
         End Using
     End Sub
 End Class
