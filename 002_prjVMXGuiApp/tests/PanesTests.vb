@@ -315,23 +315,14 @@ Public Class PanesTests
             f.chkMax.Checked = True
             f.txtMax.Text = "ten"
             Assert.Equal("数値を入力してください", f.errProvider.GetError(f.txtMax))
+            f.txtMax.Text = "99999999999"
+            Assert.Equal("数値を入力してください", f.errProvider.GetError(f.txtMax))
             f.chkMin.Checked = True
             f.txtMin.Text = "5"
             f.txtMax.Text = "3"
             Assert.EndsWith("が大きいです", f.errProvider.GetError(f.txtMax))
             f.txtMax.Text = "10"
             Assert.Equal("", f.errProvider.GetError(f.txtMax))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ParamMarksALimitTooLargeForAnInteger()
-        mSerializer.GetMement(Menu & "2\PARAM")
-        Using f As New frmParam
-            f.SetMement(Proxy(Menu & "2\PARAM\order"))
-            f.chkMax.Checked = True
-            f.txtMax.Text = "99999999999"
-            Assert.Equal("数値を入力してください", f.errProvider.GetError(f.txtMax))
         End Using
     End Sub
 End Class
