@@ -95,7 +95,7 @@ namespace DaltaLix.Util
             }
             catch (Exception e)
             {
-                Debug.WriteLine(e.StackTrace.ToString());
+                Debug.WriteLine(e.StackTrace);
                 throw;
             }
             finally
@@ -184,7 +184,6 @@ namespace DaltaLix.Util
 
             Type t;
             Assembly asy;
-            bool success;
             try
             {
                 if (fst == null) return null;
@@ -230,19 +229,14 @@ namespace DaltaLix.Util
             }
             catch (Exception e)
             {
-                Debug.WriteLine(e.StackTrace.ToString());
+                Debug.WriteLine(e.StackTrace);
                 return null;
             }
-            finally
-            {
-            }
 
-            t = null;
-            asy = null;
-            success = Func.FindType(classfullname, out asy, out t);
+            Func.FindType(classfullname, out asy, out t);
             // ToArray with a null type throws, and ansa holds only objects of classfullname, so
             // the lookup has to resolve the same type that Func.CreateInstance built.
-            return (Array)ansa.ToArray(t);
+            return ansa.ToArray(t);
 
         }
         /// <summary>
@@ -253,18 +247,8 @@ namespace DaltaLix.Util
         /// <returns></returns>
         public Array FindParams(Array oa, MatchObject match)
         {
-            StreamReader sr = null;
-            string line = "";
-            string key = "";
-            string oneline = "";
-            string istr = "";
             ArrayList ansa = new ArrayList();
             object currento = null;
-            string[] str1 = null;
-            string[] str2 = null;
-            int n2 = 0;
-            int n1 = 0;
-            int i = 0;
 
             int n = 0;
             int m = 0;
@@ -291,22 +275,12 @@ namespace DaltaLix.Util
             if (m == 0) return null;
             Type t = oa.GetType().GetElementType();
 
-            return (Array)ansa.ToArray(t);
+            return ansa.ToArray(t);
         }
         public int[] FindParamsIndex(Array oa, MatchObject match)
         {
-            StreamReader sr = null;
-            string line = "";
-            string key = "";
-            string oneline = "";
-            string istr = "";
             ArrayList ansa = new ArrayList();
             object currento = null;
-            string[] str1 = null;
-            string[] str2 = null;
-            int n2 = 0;
-            int n1 = 0;
-            int i = 0;
 
             int n = 0;
             int m = 0;
