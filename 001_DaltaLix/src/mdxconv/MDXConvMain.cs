@@ -144,7 +144,7 @@ namespace mdxconv
             if (sp != "0") sp = "1"; // others set 1
 
             // Any non-empty -d value turns debug on, including "0".
-            bool debug = sd != "" ? true : false;
+            bool debug = sd != "";
 
             FileInfo fc = new FileInfo(sc);
             FileInfo fm = new FileInfo(sm);
@@ -268,7 +268,7 @@ namespace mdxconv
                         parth = MDXUtil.MDXQuery3(mdx_dsn, sql);
                         // A null parameter table from the cube query means the follow-up SQL query
                         // is not run.
-                        is_mdx_query = parth == null ? false : true;
+                        is_mdx_query = parth != null;
                         if (is_mdx_query == true)
                         {
                             ParamExpander pe = new ParamExpander();
@@ -287,8 +287,8 @@ namespace mdxconv
             }
             catch (Exception e)
             {
-                Debug.WriteLine(e.StackTrace.ToString());
-                if (debug) System.Console.Out.WriteLine(e.StackTrace.ToString());
+                Debug.WriteLine(e.StackTrace);
+                if (debug) System.Console.Out.WriteLine(e.StackTrace);
                 return 3;
             }
             finally

@@ -35,8 +35,7 @@ namespace DaltaLix.Util
             // two expansions at the same time.
             m_o = o;
 
-            string ret = m_regex.Replace(from, m_me);
-            return ret;
+            return m_regex.Replace(from, m_me);
         }
         /// <summary>
         /// SのTextを置き換えてDに渡す．置き換えるパラメータをoから取得する．
@@ -79,7 +78,7 @@ namespace DaltaLix.Util
             }
             catch (Exception e)
             {
-                Debug.WriteLine(e.StackTrace.ToString());
+                Debug.WriteLine(e.StackTrace);
                 b = false;
             }
             finally
@@ -109,7 +108,7 @@ namespace DaltaLix.Util
 
             Debug.WriteLine(pe.Expand("aa#{bbb}", "bbb=xxx"));
             Debug.WriteLine(pe.Expand("aa#{bbb}", "ccc=xxx"));
-            string a = pe.Expand("aa#{bbb}", null);
+            pe.Expand("aa#{bbb}", null);
             Debug.WriteLine(pe.Expand("aa#{bbb}  xx#{yyy} ###aa#{bbb}", "bbb=abc,yyy=444"));
             Debug.WriteLine(Environment.CurrentDirectory);
             Debug.WriteLine(Directory.GetCurrentDirectory());

@@ -91,8 +91,6 @@ namespace DaltaLix.Util
         protected bool IsDerivedClass(Type t, Type supert)
         {
             Type tmp = t;
-            // This check repeats the first pass of the loop below, so removing it changes nothing.
-            if (tmp == supert) return true;
             while (tmp != null)
             {
                 if (tmp == supert) return true;
@@ -190,10 +188,7 @@ namespace DaltaLix.Util
                     for (int i = 0; i < methods.Length; i++)
                     {
                         m = methods[i];
-                        if (m.Name == key)
-                        {
-                        }
-                        else continue;
+                        if (m.Name != key) continue;
 
                         pars = m.GetParameters();
                         // Overloads with another signature are skipped, so Baz(string) is picked
@@ -234,7 +229,7 @@ namespace DaltaLix.Util
             }
             catch (Exception e)
             {
-                Debug.WriteLine(e.GetType().ToString() + "\n" + e.StackTrace.ToString());
+                Debug.WriteLine(e.GetType().ToString() + "\n" + e.StackTrace);
                 return null;
             }
             return null;
