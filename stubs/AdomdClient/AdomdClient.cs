@@ -181,6 +181,6 @@ namespace Microsoft.AnalysisServices.AdomdClient
 
     public class CubeCollection : List<CubeDef>
     {
-        public CubeDef Find(string index) { return this.FirstOrDefault(c => c.Name == index); }
+        public CubeDef Find(string name) { return this.FirstOrDefault(c => c.Name == name); }
     }
 }
