@@ -239,7 +239,6 @@ Public Class clsMenuDetailProxy
     ''' [A.x, B.y] with current results A.x and C.z becomes [A.x, C.z].
     ''' </summary>
     Public Sub GetAllResultsOrder()
-        Dim getter As New ArrayList
         Dim orderItem As clsResultOrderItem
         Dim result As clsResult
         Dim allChecks As New ArrayList

@@ -48,37 +48,35 @@ Public Class clsObservable
 			check = New Hashtable
 		End If
 
-		Dim hoge As Integer = CInt(args(0))
+		Dim code As Integer = CInt(args(0))
 
-		If check.ContainsKey(hoge) Then
-			check.Item(hoge) += 1
+		If check.ContainsKey(code) Then
+			check.Item(code) += 1
 		Else
-			check.Add(hoge, 1)
+			check.Add(code, 1)
 		End If
 
 
 		' A count above 1 means the same code is already being sent, so the nested call undoes its
 		' count and returns.
-		If check(hoge) > 1 Then
-			check.Item(hoge) -= 1
+		If check(code) > 1 Then
+			check.Item(code) -= 1
 			Return result
 		End If
 
 		Try
 			i = 0
 			Dim observer As IObserver
-			Dim obj As Object
 			For Each observer In observers
-				obj = observer
 				' The observed object itself is not told of its own change.
-				If Not obj.Equals(mObservableObject) Then
+				If Not observer.Equals(mObservableObject) Then
 					result(i) = observer.UpdateStatus(args)
 				End If
 				i += 1
 			Next observer
 		Finally
 			' Runs even when an observer throws, so the code is not left blocked.
-			check.Item(hoge) -= 1
+			check.Item(code) -= 1
 		End Try
 
 		Return result

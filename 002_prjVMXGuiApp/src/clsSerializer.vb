@@ -54,23 +54,23 @@ Public Class clsSerializer
         Next
 
         Dim a As ArrayList
-        Dim newestTime, tmp As DateTime
-        Dim newestFilename, filename As String
+        Dim oldestTime, tmp As DateTime
+        Dim oldestFilename, filename As String
         For Each a In d.Values
             ' Starting from the current time, any file created in the past replaces this start
             ' value. If no file is earlier, a(0) is kept.
-            newestTime = System.DateTime.Now
-            newestFilename = a(0)
+            oldestTime = System.DateTime.Now
+            oldestFilename = a(0)
             For Each filename In a
                 tmp = File.GetCreationTime(filename)
-                If tmp < newestTime Then
-                    newestTime = tmp
-                    newestFilename = filename
+                If tmp < oldestTime Then
+                    oldestTime = tmp
+                    oldestFilename = filename
                 End If
             Next
 
             For Each filename In a
-                If filename <> newestFilename Then
+                If filename <> oldestFilename Then
                     icon = DirectCast(filenameToIcon(filename), clsIcon)
                     Dim signature As String = GenerateSignature()
                     Log("Regenerate icon " & icon.Key & " signaute " & icon.Signature & " => " & signature)
@@ -117,8 +117,6 @@ Public Class clsSerializer
                     End If
                     mKeyToIcon.Add(icon.Key, icon)
                     IconList.Add(icon)
-                    For Each menu As clsMenu In icon.MenuList
-                    Next
                     filenameToIcon.Add(filepath, icon)
                 End Using
             Catch ex As Exception When TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is Xml.XmlException
@@ -173,11 +171,9 @@ Public Class clsSerializer
 
         '--- build from flat data
         Dim nodeKey As Integer
-        Dim keys() As Integer
         ' After this loop every node in Nodes has exactly one icon in mKeyToIcon.
         ' installTargetIconList relies on that when it looks icons up by node key.
         If Not Nodes Is Nothing Then
-            keys = Nodes.Keys()
             For Each nodeKey In Nodes.Keys
                 Dim node As clsVdmNodeIfo = Nodes.GetNodeByKeyPath(nodeKey)
 
@@ -251,7 +247,7 @@ Public Class clsSerializer
     ''' proxy under the menu. mMenuGroupList is appended to, never cleared.
     ''' </summary>
     Private Sub Build()
-        Dim nameToSignature As New ArrayList
+        Dim groupNameList As New ArrayList
         Dim targetIconList As New ArrayList
         Dim titleList As New ArrayList
         Dim keyList As New ArrayList
@@ -298,7 +294,7 @@ Public Class clsSerializer
                     ' fills proxies it finds by signature.
                     installTargetIconList(menuProxy, icon.Key)
 
-                    nameToSignature.Add(menuGroupProxy.Name)
+                    groupNameList.Add(menuGroupProxy.Name)
                     targetIconList.Add(menuGroupProxy.Key)
 
                     titleList.Add(menuProxy.Name)
@@ -331,7 +327,7 @@ Public Class clsSerializer
         For index = 0 To i - 1
             ' For each top-level menu, in Build order, listeners receive the group name, group
             ' key, menu name and menu signature.
-            mObservable.Notify(NotifyCmd.INSTALL_MENU, nameToSignature(index), targetIconList(index), titleList(index), keyList(index))
+            mObservable.Notify(NotifyCmd.INSTALL_MENU, groupNameList(index), targetIconList(index), titleList(index), keyList(index))
         Next
 
         Dim menuProxyItem As clsMenuProxy
@@ -810,7 +806,6 @@ Public Class clsSerializer
         ' One slot for each path segment.
         Dim m(Split(treePath, "\").Length - 1) As clsMement
         Dim count As Integer = 0
-        Dim preMement As clsMementProxy = Nothing
         For Each menuGroupProxy As clsMenuGroupProxy In mMenuGroupList
             If menuGroupProxy.Key = a(0) Then
                 o = menuGroupProxy
@@ -824,7 +819,6 @@ Public Class clsSerializer
         ' Stops as soon as a level is missing, leaving o as Nothing.
         While Not o Is Nothing AndAlso a.Length > 1
             a = Split(a(1), "\", 2)
-            preMement = CType(o, clsMementProxy)
             o = CType(o, clsMementProxy).GetInnerContent(a(0))
             m(count) = CType(o, clsMement)
             count = count + 1
@@ -1104,18 +1098,18 @@ Public Class clsSerializer
                        ByVal oldMenuName As String)
 
         Dim menu As clsMenu
-        Dim menuProxyA As clsMenuGroupProxy = CType(GetMement(key), clsMenuGroupProxy)
-        Dim menuProxyB As clsMenuProxy = Nothing
+        Dim menuGroupProxy As clsMenuGroupProxy = CType(GetMement(key), clsMenuGroupProxy)
+        Dim menuProxy As clsMenuProxy = Nothing
 
-        If Not menuProxyA Is Nothing Then
-            For Each mp As clsMenuProxy In menuProxyA.MenuList
+        If Not menuGroupProxy Is Nothing Then
+            For Each mp As clsMenuProxy In menuGroupProxy.MenuList
                 If mp.Name = oldMenuName Then
-                    menuProxyB = mp
+                    menuProxy = mp
                 End If
             Next
 
-            If Not menuProxyB Is Nothing Then
-                menuProxyA.MenuList.Remove(menuProxyB)
+            If Not menuProxy Is Nothing Then
+                menuGroupProxy.MenuList.Remove(menuProxy)
             End If
         End If
 
@@ -1181,7 +1175,7 @@ Public Class clsSerializer
                     Dim contentKey As String = CStr(args(3))
                     commandProxy.Remove(contentKey)
 
-                Case modUtilForForm.NotifyCmd.REQUEST_PARAM_ENTRY
+                Case modUtilForForm.NotifyCmd.SET_MENU_TITLE
                     name = CStr(args(1))
                     key = CStr(args(2))
                     menuName = CStr(args(3))
