@@ -28,8 +28,7 @@ Public Class GraphIfoParser
                     s = s.Trim
                     ' Lines starting with "##" are skipped. Only the text between the first and
                     ' second "=" is kept as the value.
-                    If s.StartsWith("##") Then
-                    Else
+                    If Not s.StartsWith("##") Then
                         Dim k As String
                         Dim v As String
                         Dim buff As String() = s.Split("="c)
@@ -120,11 +119,11 @@ Public Class GraphIfoParser
                         x *= sheetDpi
                         y *= sheetDpi
                     Case "cm"
-                        x = (x / 2.54) * sheetDpi
-                        y = (y / 2.54) * sheetDpi
+                        x = (x / INCH2CM) * sheetDpi
+                        y = (y / INCH2CM) * sheetDpi
                     Case "mm"
-                        x = ((x / 10.0) / 2.54) * sheetDpi
-                        y = ((y / 10.0) / 2.54) * sheetDpi
+                        x = ((x / 10.0) / INCH2CM) * sheetDpi
+                        y = ((y / 10.0) / INCH2CM) * sheetDpi
                 End Select
             Else
                 x *= sheetDpi

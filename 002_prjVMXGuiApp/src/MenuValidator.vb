@@ -58,7 +58,6 @@ Public Class MenuValidator
 	End Function
 
 	Public Function Check(ByVal data As Object) As Boolean Implements IValidator.Check
-		Dim menuName As String = DirectCast(data, String)
-		Return MenuNameToSignature.ContainsKey(menuName)
+		Return MenuNameToSignature.ContainsKey(DirectCast(data, String))
 	End Function
 End Class

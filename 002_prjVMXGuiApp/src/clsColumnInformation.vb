@@ -107,10 +107,8 @@ Public Class clsExternalProjectColumnInformation
 		End If
 
 		Dim cli As String = GetVAPRootDir() + "\VMXGUIConfig.exe"
-		Dim dir As String = ""
 
 		Dim varFilePath As String = Nothing
-		Dim dataFilePath As String = Nothing
 		If mDataFilePath Is Nothing Then
 			For Each rf As String In mNode.ResultVarFiles
 				' When several result files end with the name, the last one wins.
@@ -134,7 +132,6 @@ Public Class clsExternalProjectColumnInformation
 
 			Dim args As ArrayList = New ArrayList
 			Dim argStr As String = Nothing
-			Dim cmd As String = " getcolinfo -d """ + mRootDir + """ -i """ + varFilePath + """ -o """ + tmpOutputPath
 			args.Add("--pythonpath=" + getPythonLoadPath)
 			args.Add("--logfile=" + getGUIConfigLogPath)
 			args.Add("getcolinfo")

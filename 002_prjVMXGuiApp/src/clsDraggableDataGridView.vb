@@ -44,7 +44,7 @@ Partial Public Class clsDraggableDataGridView
 			' begin a drag.
 			If mDragBoxFromMouseDown <> Rectangle.Empty AndAlso Not mDragBoxFromMouseDown.Contains(e.X, e.Y) Then
 				' ドラッグ実行
-				Dim dropEffect As DragDropEffects = mDataGridView.DoDragDrop( _
+				mDataGridView.DoDragDrop( _
 						mDataGridView.Rows(mRowIndexFrom), DragDropEffects.Move)
 			End If
 		End If
@@ -73,7 +73,6 @@ Partial Public Class clsDraggableDataGridView
 	Private Sub On_CellPainting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs)
 		' ドラッグ中に、ドロップできる位置に線で表示
 		If e.RowIndex = mRowIndexCurrent AndAlso mRowIndexCurrent < Me.mDataGridView.RowCount - 1 Then
-			Dim p As Pen = New Pen(Color.Red, 2)
 			e.Graphics.DrawLine(Pens.PaleGoldenrod, _
 			   e.CellBounds.Left, e.CellBounds.Top - 1, _
 			   e.CellBounds.Right, e.CellBounds.Top - 1)

@@ -149,7 +149,6 @@ Public Class clsGV2Runner
 			Exit Function
 		End If
 		Dim arg As String
-		Dim argWithSpc As String
 		Dim buf As String = ""
 
 		' Index 0 is the executable path and is always wrapped in quotes. Arguments containing spaces
@@ -161,8 +160,7 @@ Public Class clsGV2Runner
 			End If
 
 			If arg.IndexOf(" ") > -1 Then
-				argWithSpc = """" + arg + """"
-				buf = buf + argWithSpc
+				buf = buf + """" + arg + """"
 			Else
 				buf = buf + arg
 			End If
@@ -170,11 +168,11 @@ Public Class clsGV2Runner
 		modUtilForForm.Log("Launch:" + mCmd(0) + " " + buf)
 		Shell("""" + mCmd(0) + """ " + buf, AppWinStyle.NormalFocus)
 		' Shell returns at once, and the viewer's process id comes from the lock file.
-		Dim LockFilePath As String = Me.readLockFile(mLockFilePath)
-		If Not LockFilePath Is Nothing Then
+		Dim processIdText As String = Me.readLockFile(mLockFilePath)
+		If Not processIdText Is Nothing Then
 			' The lock file must hold the viewer's decimal process id. Exited is raised through
 			' syncObj when it is set.
-			Dim p As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessById(CInt(LockFilePath))
+			Dim p As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessById(CInt(processIdText))
 			p.EnableRaisingEvents = True
 			AddHandler p.Exited, proc
 			p.SynchronizingObject = syncObj

@@ -81,7 +81,7 @@ Public Class clsResult
     ''' never changed.
     ''' </summary>
     Public Function LoadColumnInformation(Optional ByVal forceClear As Boolean = False) As Integer
-        Dim newColName As String
+        Dim savedColName As String
         Dim colType As Integer = 0
         Dim result As Integer
         Dim index As Integer
@@ -108,13 +108,13 @@ Public Class clsResult
                     ' A type code other than 1, 2 or 3 is shown as text, so FormatList and
                     ' AlignList stay in step with ColNameList.
                     Select Case colType
-                        Case 1 'character
+                        Case VMSColType.TString 'character
                             Me.Table.FormatList.Add("%s")
                             Me.Table.AlignList.Add("left")
-                        Case 2 'integer
+                        Case VMSColType.TInteger 'integer
                             Me.Table.FormatList.Add("%d")
                             Me.Table.AlignList.Add("right")
-                        Case 3 'real
+                        Case VMSColType.TDouble 'real
                             Me.Table.FormatList.Add("%f")
                             Me.Table.AlignList.Add("right")
                         Case Else
@@ -122,20 +122,20 @@ Public Class clsResult
                             Me.Table.AlignList.Add("left")
                     End Select
                 Next
-                result = 0
+                result = ColumnStatus.OK
             ElseIf Me.Table.ColNameList.Count <> Me.mColInformation.ColNames.Count Then
-                result = 1
+                result = ColumnStatus.ChangeNCol
             Else
-                For Each newColName In Me.Table.ColNameList
-                    If Me.mColInformation.ColNames.Contains(newColName) = False Then
-                        result = 2
+                For Each savedColName In Me.Table.ColNameList
+                    If Me.mColInformation.ColNames.Contains(savedColName) = False Then
+                        result = ColumnStatus.ChangeColName
                         Return result
                     End If
                 Next
-                result = 0
+                result = ColumnStatus.OK
             End If
         Else
-            result = 3
+            result = ColumnStatus.NotReady
         End If
         Return result
     End Function

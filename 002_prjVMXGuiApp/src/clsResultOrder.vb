@@ -42,9 +42,7 @@ Public Class clsResultOrderItem
     Public IsConfigured As Boolean
     Public Property TableEnable() As Boolean
         Get
-            Dim bResult As Boolean
-            bResult = mEnabled(TABLEINDEX)
-            Return bResult
+            Return mEnabled(TABLEINDEX)
         End Get
         Set(ByVal value As Boolean)
             mEnabled(TABLEINDEX) = value

@@ -80,20 +80,17 @@ Public Class clsVdmNodeIfo
 			Dim name As String
 			' For example, Key 12 gives "vdmNode12.table_graph_view.$$$.ifo" in the base folder.
 			name = "vdmNode" & CStr(Key) & ".table_graph_view.$$$.ifo"
-			Dim result As String = My.Computer.FileSystem.CombinePath(mIfoBaseDir, name)
-			Return result
+			Return My.Computer.FileSystem.CombinePath(mIfoBaseDir, name)
 		End Get
 	End Property
 
 	''' <summary>これの結果の.modファイルが存在しているか</summary>
 	Public ReadOnly Property HaveModel() As Boolean
 		Get
-			Dim res As Boolean
 			Dim name As String
 			name = "vdmNode" & CStr(Key) & ".result.mod"
 			name = My.Computer.FileSystem.CombinePath(mIfoBaseDir, name)
-			res = My.Computer.FileSystem.FileExists(name)
-			Return res
+			Return My.Computer.FileSystem.FileExists(name)
 		End Get
 	End Property
 
@@ -230,8 +227,7 @@ Public Class clsVdmNodeIfo
 	End Function
 
 	Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-		Dim s As System.Collections.IEnumerator = New clsVdmNodeIterator(Me)
-		Return s
+		Return New clsVdmNodeIterator(Me)
 	End Function
 
 	Public Sub ReadIfoFile()
@@ -290,7 +286,6 @@ Public Class clsVdmNodeIfo
 
 	Public Function CompareTo1(ByVal other As clsVdmNodeIfo) As Integer Implements System.IComparable(Of clsVdmNodeIfo).CompareTo
 		' Nodes are ordered by OrderedIndex, which every node starts at 0.
-		Dim result As Integer = Me.OrderedIndex.CompareTo(other.OrderedIndex)
-		Return result
+		Return Me.OrderedIndex.CompareTo(other.OrderedIndex)
 	End Function
 End Class

@@ -116,26 +116,26 @@ Public Class clsVdmNodeIfoCollection
 					If count > 0 Then
 						If fields.Length = 3 Then
 
-							Dim propagationSrc As String = fields(0)
-							Dim propagationDist As String = fields(1)
-							Dim tblName As String = fields(2)
-							Dim propDistParts As String() = Split(propagationDist, "\", 2)
-							' When the destination's leading key already names a node, the row
+							Dim iconName As String = fields(0)
+							Dim keyPath As String = fields(1)
+							Dim ifoFileName As String = fields(2)
+							Dim keyParts As String() = Split(keyPath, "\", 2)
+							' When the key's leading part already names a node, the row
 							' adds an inner node to it. That happens only if all three fields have
 							' a part after a backslash. Otherwise the row creates a new top-level
 							' node.
-							If mNodes.ContainsKey(CInt(propDistParts(0))) Then
+							If mNodes.ContainsKey(CInt(keyParts(0))) Then
 
-								Dim distNode As clsVdmNodeIfo = mNodes(CInt(propDistParts(0)))
-								Dim propSrcParts As String() = Split(propagationSrc, "\", 2)
-								Dim innerName As String() = Split(tblName, "\", 2)
+								Dim outerNode As clsVdmNodeIfo = mNodes(CInt(keyParts(0)))
+								Dim nameParts As String() = Split(iconName, "\", 2)
+								Dim ifoFileNameParts As String() = Split(ifoFileName, "\", 2)
 
-								If propSrcParts.Length = 2 AndAlso propDistParts.Length = 2 AndAlso innerName.Length = 2 Then
-									distNode.CreateInner(propSrcParts(1), propDistParts(1), innerName(1))
+								If nameParts.Length = 2 AndAlso keyParts.Length = 2 AndAlso ifoFileNameParts.Length = 2 Then
+									outerNode.CreateInner(nameParts(1), keyParts(1), ifoFileNameParts(1))
 								End If
 							Else
 
-								Dim nd As New clsVdmNodeIfo(propagationSrc, propagationDist, tblName, mRootDir)
+								Dim nd As New clsVdmNodeIfo(iconName, keyPath, ifoFileName, mRootDir)
 								mNodes.Add(nd.Key, nd)
 								mKeys.Add(nd.Key)
 
@@ -266,8 +266,7 @@ Public Class clsVdmNodeIfoCollection
 						End If
 
 						If Not srcNode.ChildNodeTable.ContainsKey(srcTableNameTmp) Then
-							Dim alTmp As New ArrayList
-							srcNode.ChildNodeTable.Add(srcTableNameTmp, alTmp)
+							srcNode.ChildNodeTable.Add(srcTableNameTmp, New ArrayList)
 						End If
 						Dim al As ArrayList = srcNode.ChildNodeTable(srcTableNameTmp)
 						al.Add(dstNode)
@@ -303,8 +302,7 @@ Public Class clsVdmNodeIfoCollection
 						' This map is keyed by the raw table names, not the resolved ones.
 						If Not srcNode.OutputToChildInput.ContainsKey(srcTablePath) Then
 
-							Dim childInputDstList As New ArrayList
-							srcNode.OutputToChildInput.Add(srcTablePath, childInputDstList)
+							srcNode.OutputToChildInput.Add(srcTablePath, New ArrayList)
 						End If
 
 						Dim inner As ArrayList = srcNode.OutputToChildInput(srcTablePath)
@@ -417,6 +415,5 @@ Public Class clsVdmNodeIterator
 		mStop.Clear()
 		mQueue.Clear()
 		mQueue.Enqueue(mRoot)
-		Return
 	End Sub
 End Class
