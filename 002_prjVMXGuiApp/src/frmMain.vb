@@ -269,7 +269,6 @@ Public Class frmMain
     End Sub
 
     Private Sub loadLeftPain(ByVal form As Form, ByVal controllist() As Control)
-        Dim observer As IObserver = form
         leftPainPanel.Controls.Clear()
         leftPainPanel.Controls.AddRange(controllist)
     End Sub
@@ -396,12 +395,12 @@ Public Class frmMain
 
         Dim node As clsVdmNodeIfo = mNodes.GetNodeByKey(key)
         If Not node Is Nothing Then
-            For Each node2 As clsVdmNodeIfo In node
-                For Each node3 As clsVdmNodeIfo In node2
-                    If node2.ParentNodes.Contains(node3) Then
+            For Each child As clsVdmNodeIfo In node
+                For Each parent As clsVdmNodeIfo In child
+                    If child.ParentNodes.Contains(parent) Then
                         Try
-                            Log("Call:mVmsObj.changeArrowColorForVMX(" & CStr(node3.Key) & ", " & CStr(node2.Key) & ")")
-                            mVmsObj.changeArrowColorForVMX(node3.Key, node2.Key)
+                            Log("Call:mVmsObj.changeArrowColorForVMX(" & CStr(parent.Key) & ", " & CStr(child.Key) & ")")
+                            mVmsObj.changeArrowColorForVMX(parent.Key, child.Key)
                         Catch ex As Exception
                             MsgBox("changeArrowColorForVMX:" & ex.Message)
                             Log("changeArrowColorForVMX:" & ex.ToString)

@@ -463,8 +463,7 @@ Public Class frmTree
                     mLastKey)
             Case 4
                 'メニュー詳細
-                Dim tmp_str As String = node.Name
-                Dim tmp() As String = tmp_str.Split("\")
+                Dim tmp() As String = node.Name.Split("\")
                 Dim cmd As Integer = 0
                 ' Level-4 nodes are variable nodes whose Name is the full key, so the
                 ' second-to-last segment is the parent's suffix: "G1\M1\I1\PARAM\v1" gives
@@ -539,7 +538,7 @@ Public Class frmTree
     '----------------------------------------------------
     '　ノード選択
     '----------------------------------------------------
-    Private Sub AfterSelect(ByVal sendar As Object, ByVal e As TreeViewEventArgs)
+    Private Sub AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs)
         ' The form is opened before the highlight and expansion change.
         notifyOpenForm(e.Node)
         Dim node As TreeNode = e.Node

@@ -161,7 +161,7 @@ Module modUtilForForm
     Public Function getPkgIDList() As ArrayList
         Dim SubPath As String = "MivaRen\VAP\pkg"
         Dim iniFiles As ArrayList
-        Dim iniPaths As ArrayList
+        Dim pkgIDs As ArrayList
         Dim C_dir As String
         Dim iniBaseDirs() As String
 
@@ -183,11 +183,11 @@ Module modUtilForForm
             End If
         Next
 
-        iniPaths = New ArrayList
+        pkgIDs = New ArrayList
         For Each FileName As String In iniFiles
-            iniPaths.Add(IO.Path.GetFileNameWithoutExtension(FileName))
+            pkgIDs.Add(IO.Path.GetFileNameWithoutExtension(FileName))
         Next
-        Return iniPaths
+        Return pkgIDs
     End Function
 
     ''' <summary>
@@ -491,7 +491,6 @@ FINISH:
             '----------------------------------------------------------------------
             ' コンボボックスにアイコン名をセット
             '----------------------------------------------------------------------
-            Dim nodeList As New ArrayList
             Dim iconInfos(nds.Keys.Length - 1) As clsDataSource
             ' The selection is read before DataSource is replaced, because rebinding resets it. It
             ' is then restored below only if the same value is still listed, otherwise the first
@@ -503,7 +502,7 @@ FINISH:
                 Dim n As String = CType(nds.Keys(i), String)
 
                 ' Keys must be numeric strings, because CInt throws on anything else.
-                Dim nv As clsVdmNodeIfo = CType(nds.GetNodeByKey(CInt(n)), clsVdmNodeIfo)
+                Dim nv As clsVdmNodeIfo = nds.GetNodeByKey(CInt(n))
 
                 Dim inf As clsDataSource
 
@@ -681,7 +680,7 @@ FINISH:
         If (match2 AndAlso selectedVar2 IsNot Nothing) Then
             SetSelectedValue(cmbVar, selectedVar2)
         ElseIf V2.Length > 0 Then
-            SetSelectedValue(cmbVar, CType(V2(0), clsDataSource).Value)
+            SetSelectedValue(cmbVar, V2(0).Value)
         End If
         Return V2
     End Function
