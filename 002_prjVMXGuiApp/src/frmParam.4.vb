@@ -18,8 +18,7 @@ Partial Public Class frmParam : Inherits System.Windows.Forms.Form : Implements 
 
         ' Store the current text under the type being left, before any branch below overwrites
         ' cmbDefaultStatic.Text.
-        Dim lastValue As String = mLastStaticDefaultType
-        Select Case lastValue
+        Select Case mLastStaticDefaultType
             Case "boolean"
                 mLastStaticDefaultBoolean = defaultText
             Case "integer"
@@ -111,7 +110,6 @@ Partial Public Class frmParam : Inherits System.Windows.Forms.Form : Implements 
         Dim control, type As String
         Dim existsMaxMin As Boolean
 
-        control = Nothing
         control = getSelectedValue(cmbControl)
         type = getSelectedValue(cmbDataType)
         existsMaxMin = False
@@ -664,9 +662,8 @@ Partial Public Class frmParam : Inherits System.Windows.Forms.Form : Implements 
                 End If
             End If
         ElseIf Not (selectedVarname Is Nothing OrElse selectedVarname.Length = 0) Then
-            Dim matchedName As String
-            If selectedIconname Is Nothing And CInt(mNodeKey) > 0 Then '現在の入力名称情報を提供するための準備
-                colLoaded = getInputColumnInformation(CInt(mNodeKey), selectedVarname, Nodes)
+            If selectedIconname Is Nothing And mNodeKey > 0 Then '現在の入力名称情報を提供するための準備
+                colLoaded = getInputColumnInformation(mNodeKey, selectedVarname, Nodes)
                 If Not colLoaded Is Nothing Then
                     colLoaded.load()
                     ReDim colObj(colLoaded.ColNames.Count - 1)
@@ -679,7 +676,6 @@ Partial Public Class frmParam : Inherits System.Windows.Forms.Form : Implements 
                     cmbColname.ValueMember = "Value"
                 End If
             ElseIf Not (selectedIconname Is Nothing OrElse selectedIconname = "") Then
-                matchedName = selectedIconname & ":" & selectedVarname
                 If Not projectPath Is Nothing Then
                     ' The icon value is converted with CInt, so the icon combo's values must be
                     ' numeric keys.
@@ -794,7 +790,7 @@ Partial Public Class frmParam : Inherits System.Windows.Forms.Form : Implements 
     ''' <summary>
     ''' File selection changes which tabs and fields apply, so the whole layout is rebuilt.
     ''' </summary>
-    Private Sub chkSeectFile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSelectFile.CheckedChanged
+    Private Sub chkSelectFile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSelectFile.CheckedChanged
         changeForControlType()
     End Sub
 

@@ -139,12 +139,10 @@ Partial Public Class frmParam
     End Sub
     Private Function checkInteger(ByVal txt As TextBox, ByVal e As System.ComponentModel.CancelEventArgs) As String
         Dim msg As String
-        Dim cmbMax, cmbMin As Double
+        Dim maxValue, minValue As Double
         Dim chkTmp As CheckBox = Nothing
-        Dim txtTmp As TextBox = Nothing
 
         msg = ""
-        chkTmp = Nothing
         Try
             ' Until the form is initialized, nothing is parsed and no error marker is touched, so
             ' text set during setup raises no errors.
@@ -152,14 +150,14 @@ Partial Public Class frmParam
 
             If txt.Enabled Then
                 If txt.Name = Me.txtMax.Name Then
-                    chkTmp = CType(Me.chkMax, System.Windows.Forms.CheckBox)
+                    chkTmp = Me.chkMax
                     ' Non-numeric text throws here and falls to the outer catch, which sets
                     ' "数値を入力してください".
-                    cmbMax = Double.Parse(Me.txtMax.Text)
+                    maxValue = Double.Parse(Me.txtMax.Text)
 
                 ElseIf txt.Name = Me.txtMin.Name Then
-                    chkTmp = CType(Me.chkMin, System.Windows.Forms.CheckBox)
-                    cmbMin = Double.Parse(Me.txtMin.Text)
+                    chkTmp = Me.chkMin
+                    minValue = Double.Parse(Me.txtMin.Text)
 
                 End If
             Else
@@ -190,13 +188,13 @@ Partial Public Class frmParam
                     ' parsed here, and a bad value in it is ignored by the inner catch, so the
                     ' error shows only on the box the user is in.
                     If txt.Name = Me.txtMax.Name Then
-                        cmbMin = Double.Parse(Me.txtMin.Text)
+                        minValue = Double.Parse(Me.txtMin.Text)
                     ElseIf txt.Name = Me.txtMin.Name Then
-                        cmbMax = Double.Parse(Me.txtMax.Text)
+                        maxValue = Double.Parse(Me.txtMax.Text)
                     End If
                     ' With min 10 and max 5, the message reads chkMax.Text & "より" & chkMin.Text &
                     ' "が大きいです".
-                    If Me.chkMax.Checked AndAlso Me.chkMin.Checked AndAlso cmbMin > cmbMax Then
+                    If Me.chkMax.Checked AndAlso Me.chkMin.Checked AndAlso minValue > maxValue Then
                         msg = chkMax.Text & "より" & chkMin.Text & "が大きいです"
                     End If
                     If msg.Length = 0 Then
