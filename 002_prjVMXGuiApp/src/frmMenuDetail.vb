@@ -284,20 +284,20 @@ Public Class frmMenuDetail
         ColLabel.Width = 100
         ColLabel.SortMode = DataGridViewColumnSortMode.Automatic
 
-        Me.grdOrder.Columns.Add(DirectCast(ColLabel, DataGridViewColumn))
+        Me.grdOrder.Columns.Add(ColLabel)
         colIconName = New DataGridViewTextBoxColumn
         colIconName.HeaderText = "アイコン名"
         colIconName.Width = 100
         colIconName.SortMode = DataGridViewColumnSortMode.Automatic
 
-        Me.grdOrder.Columns.Add(DirectCast(colIconName, DataGridViewColumn))
+        Me.grdOrder.Columns.Add(colIconName)
 
         colVarName = New DataGridViewTextBoxColumn
         colVarName.HeaderText = "変数名"
         colVarName.Width = 80
         colVarName.SortMode = DataGridViewColumnSortMode.Automatic
 
-        Me.grdOrder.Columns.Add(DirectCast(colVarName, DataGridViewColumn))
+        Me.grdOrder.Columns.Add(colVarName)
 
         colTable = New DataGridViewComboBoxColumn
         colTable.HeaderText = "枠内表示順序"
@@ -306,7 +306,7 @@ Public Class frmMenuDetail
         colTable.SortMode = DataGridViewColumnSortMode.NotSortable
 
 
-        Me.grdOrder.Columns.Add(DirectCast(colTable, DataGridViewColumn))
+        Me.grdOrder.Columns.Add(colTable)
 
 
         mDraggable = New clsDraggableDataGridView(Me.grdOrder)
@@ -316,7 +316,6 @@ Public Class frmMenuDetail
     Private Sub insertGridOrderRow(ByVal orderItem As clsResultOrderItem)
 
         Dim cellIconName As DataGridViewTextBoxCell
-        Dim cellVarName As DataGridViewTextBoxCell
         Dim cellTable As DataGridViewComboBoxCell
         Dim row As New DataGridViewRow()
 
@@ -328,19 +327,19 @@ Public Class frmMenuDetail
 
         '型名
         cellIconName = New DataGridViewTextBoxCell()
-        row.Cells.Add(DirectCast(cellIconName, DataGridViewCell))
+        row.Cells.Add(cellIconName)
         cellIconName.Value = orderItem.IconName
         cellIconName.ReadOnly = True
 
         'VarName
-        Dim cellVarAlis As New DataGridViewTextBoxCell()
-        row.Cells.Add(cellVarAlis)
-        cellVarAlis.Value = orderItem.VarName
-        cellVarAlis.ReadOnly = True
+        Dim cellVarName As New DataGridViewTextBoxCell()
+        row.Cells.Add(cellVarName)
+        cellVarName.Value = orderItem.VarName
+        cellVarName.ReadOnly = True
 
         'Table内順序
         cellTable = New DataGridViewComboBoxCell()
-        row.Cells.Add(DirectCast(cellTable, DataGridViewCell))
+        row.Cells.Add(cellTable)
         Dim sources As New ArrayList()
         ' The combo offers only the sources the item enables. With neither enabled, a single
         ' "table" entry with empty text is still offered.
@@ -401,22 +400,21 @@ Public Class frmMenuDetail
         gridOrder.CommitEdit(DataGridViewDataErrorContexts.Commit)
 
         Dim c As Integer = 0
-        ' Item takes column then row, so col is the row index here. Rows are read in on-screen
-        ' order, which keeps the drag-and-drop order.
-        For col As Integer = 0 To gridOrder.Rows.Count - 1
+        ' Rows are read in on-screen order, which keeps the drag-and-drop order.
+        For i As Integer = 0 To gridOrder.Rows.Count - 1
 
             c = 0
 
-            label = CStr(gridOrder.Item(c, col).Value)
+            label = CStr(gridOrder.Item(c, i).Value)
 
             c += 1
-            iconName = CStr(gridOrder.Item(c, col).Value)
+            iconName = CStr(gridOrder.Item(c, i).Value)
 
             c += 1
-            varName = CStr(gridOrder.Item(c, col).Value)
+            varName = CStr(gridOrder.Item(c, i).Value)
 
             c += 1
-            priority = CStr(gridOrder.Item(c, col).Value)
+            priority = CStr(gridOrder.Item(c, i).Value)
 
             Dim result As New clsResultOrderItem()
             result.Label = label
@@ -425,7 +423,7 @@ Public Class frmMenuDetail
             result.Priority = priority
             result.Newline = newline
             menuDetail.ResultOrderItemList.Add(result)
-        Next col
+        Next i
 
         Dim item As clsResultOrderItem
         ' Unconfigured items are kept and appended after the grid rows, so they are not lost on

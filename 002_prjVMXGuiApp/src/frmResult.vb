@@ -723,10 +723,10 @@ Public Class frmResult
         Me.btnLoadColnames.Enabled = True
 
         Select Case stat
-            Case 0 : warnProvider.SetError(lblTableColumn, "")
-            Case 3 : warnProvider.SetError(lblTableColumn, "アイコンが実行済みでない場合、列情報が取得できません。") : Me.btnLoadColnames.Enabled = False
-            Case 2 : warnProvider.SetError(lblTableColumn, "設定の列名と結果データの列名が異なります。")
-            Case 1 : warnProvider.SetError(lblTableColumn, "設定の列数と結果データの列数が異なります。")
+            Case ColumnStatus.OK : warnProvider.SetError(lblTableColumn, "")
+            Case ColumnStatus.NotReady : warnProvider.SetError(lblTableColumn, "アイコンが実行済みでない場合、列情報が取得できません。") : Me.btnLoadColnames.Enabled = False
+            Case ColumnStatus.ChangeColName : warnProvider.SetError(lblTableColumn, "設定の列名と結果データの列名が異なります。")
+            Case ColumnStatus.ChangeNCol : warnProvider.SetError(lblTableColumn, "設定の列数と結果データの列数が異なります。")
         End Select
 
         loadTableColumn(result, False, False)
@@ -797,8 +797,6 @@ Public Class frmResult
         Me.chkFromPath.Checked = graph.FromPath
         modUtilForForm.SetSelectedValue(cmbGraphType, graph.GraphType, True)
 
-        Dim test As Object = modUtilForForm.GetSelectedValue(cmbGraphType)
-
         '
         ' 各ページに分かれているフォームの項目の情報をデータ情報である
         ' graph変数からロードする
@@ -842,12 +840,9 @@ Public Class frmResult
 
         Dim grd As DataGridView = Me.grdTablePagerRows
         Dim cell As DataGridViewCell = grd.CurrentCell
-        Dim col As DataGridViewColumn
         Dim row As DataGridViewRow = Nothing
         Dim val As String = ""
         Dim rowVal As String = ""
-
-        col = Nothing
 
         If cell IsNot Nothing Then
 
@@ -1088,7 +1083,7 @@ Public Class frmResult
     ''' <summary>
     ''' Cancelling validation keeps the user on the graph tab until the graph tool has exited.
     ''' </summary>
-    Private Sub tabPage2_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles tabGraph.Validating
+    Private Sub tabGraph_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles tabGraph.Validating
 
         If Me.mFlgGV2Running Then
 
