@@ -124,7 +124,7 @@ Public Class frmCommand
     End Sub
 
     Public Function UpdateStatus(ByVal ParamArray args() As Object) As Object Implements IObserver.UpdateStatus
-        Dim flag As Integer
+        Dim cmdCode As Integer
         Dim result As Object = Nothing
 
         If Not IsActive Then
@@ -134,8 +134,8 @@ Public Class frmCommand
         ' Notifications are switched off while a status update is handled and switched back on
         ' before returning.
         observable.isNotifyMode = False
-        flag = args(0)
-        Select Case flag
+        cmdCode = args(0)
+        Select Case cmdCode
             Case NotifyCmd.SET_ARG
                 ' The command is the last segment of the tree key. For example, "A\B\IMPORT" gives
                 ' "IMPORT". An unknown command leaves the description and header texts unchanged.
@@ -191,14 +191,14 @@ Public Class frmCommand
         ' Restore the colours of the previously highlighted row before highlighting the clicked
         ' one.
         If (mSelectedRow > -1) Then
-            label = mPanel.GetControlFromPosition(0, mSelectedRow)
+            label = mPanel.GetControlFromPosition(LABEL_INDEX, mSelectedRow)
             If label IsNot Nothing Then
                 label.ForeColor = Color.Black
                 label.BackColor = Color.White
             End If
         End If
         mSelectedRow = pos.Row
-        label = mPanel.GetControlFromPosition(0, mSelectedRow)
+        label = mPanel.GetControlFromPosition(LABEL_INDEX, mSelectedRow)
         If label IsNot Nothing Then
             label.ForeColor = Color.White
             label.BackColor = Color.MidnightBlue
@@ -207,7 +207,7 @@ Public Class frmCommand
 
     Private Sub openChildForm()
         If (mSelectedRow > -1) Then
-            Dim label As Label = mPanel.GetControlFromPosition(0, mSelectedRow)
+            Dim label As Label = mPanel.GetControlFromPosition(LABEL_INDEX, mSelectedRow)
             Dim name As String = label.Text
             Dim fCmd As Integer
             Select Case mCmd
@@ -245,7 +245,7 @@ Public Class frmCommand
         If (mSelectedRow > -1) Then
             ret = MsgBox("削除してもよろしいですか？", vbOKCancel, "Web分析メニュー設定")
             If (ret = vbOK) Then
-                Dim label As Label = mPanel.GetControlFromPosition(0, mSelectedRow)
+                Dim label As Label = mPanel.GetControlFromPosition(LABEL_INDEX, mSelectedRow)
                 Dim name As String = label.Text
                 Select Case mCmd
                     Case "RESULT"
@@ -267,7 +267,6 @@ Public Class frmCommand
     End Sub
 
     Private Function isEnabled(ByVal name As String) As Boolean
-        Dim retval As Boolean
         Dim row As Integer = mPanel.FindRowByLabelText(LABEL_INDEX, name)
         ' Row 0 is the header, so a name that matches no variable row reports False.
         If (row > 0) Then
@@ -279,7 +278,6 @@ Public Class frmCommand
     End Function
 
     Private Function isChecked(ByVal name As String) As Boolean
-        Dim retval As Boolean
         Dim row As Integer = mPanel.FindRowByLabelText(LABEL_INDEX, name)
         If (row > 0) Then
             Dim chk As CheckBox = CType(mPanel.GetControlFromPosition(1, row), CheckBox)
@@ -356,7 +354,7 @@ RET:
     End Sub
 
     Private Sub notifyCheckedChanged(ByVal key As String)
-        Dim cmd, cmdTmp As clsCommandProxy
+        Dim cmdTmp As clsCommandProxy
         Dim configured As IConfigured
         Dim status As Boolean
 
@@ -384,7 +382,7 @@ RET:
     Public Function GetMement( _
             Optional ByVal mement As clsMement = Nothing) As clsMement Implements IOriginator.GetMement
 
-        Dim cmd, cmdTmp As clsCommandProxy
+        Dim cmd As clsCommandProxy
         Dim configured As IConfigured
         Dim status As Boolean
 
@@ -404,7 +402,7 @@ RET:
 
     Public Sub SetMement(ByVal mement As clsMement) Implements IOriginator.SetMement
 
-        Dim cmd, cmdTmp As clsCommandProxy
+        Dim cmd As clsCommandProxy
         Dim configured As IConfigured
 
         ' The list is cleared before the Nothing check, so setting Nothing leaves an empty list.
@@ -422,7 +420,6 @@ RET:
         ' sends no CHECK_CONFIGURED.
         mLastMement = cmd
 
-        cmdTmp = Nothing
         For Each item As String In cmd.ContentNameList
             ' The row must exist before the toggle calls below, because they find the row by its
             ' label text.

@@ -65,13 +65,6 @@ Public Class frmImport
     ''' </summary>
     Private Sub Radio_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim obj As RadioButton = CType(sender, RadioButton)
-        Dim flgIsCKecked As Boolean
-        If obj.Checked Then
-            flgIsCKecked = True
-        Else
-            flgIsCKecked = False
-        End If
-
         Select Case obj.Name
             Case radioUpload.Name
                 mFlgUpload = True
@@ -153,9 +146,7 @@ Public Class frmImport
     Private Sub OpenFolderDialogButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpenFolderDialogButton.Click
         FolderBrowserDialog1.RootFolder = Environment.SpecialFolder.Desktop
         If FolderBrowserDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            Dim res As String = Nothing
-            res = FolderBrowserDialog1.SelectedPath
-            txtServerPrjFolderPath.Text = res
+            txtServerPrjFolderPath.Text = FolderBrowserDialog1.SelectedPath
         End If
     End Sub
 
@@ -250,22 +241,20 @@ Public Class frmImport
     ''' project. A passed-in mement keeps its own Mode if neither project radio is checked.
     ''' </summary>
     Public Function GetMement(Optional ByVal mement As clsMement = Nothing) As clsMement Implements IOriginator.GetMement
-        Dim res As clsMement = Nothing
-
         Dim cmd As clsImport = mement
         If cmd Is Nothing Then
             cmd = New clsImport
         End If
 
         If radioUpload.Checked Then
-            cmd.Mode = 0
+            cmd.Mode = clsImport.ImportMode.UploadFile
         ElseIf radioFileOnServer.Checked Then
-            cmd.Mode = 1
+            cmd.Mode = clsImport.ImportMode.ServerFile
         ElseIf radioAnotherIcon.Checked Then
             If radioThisPrj.Checked Then
-                cmd.Mode = 2
+                cmd.Mode = clsImport.ImportMode.SameProjectIcon
             ElseIf radioAnotherPrj.Checked Then
-                cmd.Mode = 3
+                cmd.Mode = clsImport.ImportMode.OtherProjectIcon
             End If
         End If
         cmd.ServerFilePath = txtServerFilePath.Text
@@ -295,15 +284,15 @@ Public Class frmImport
         ' Mode 0 is never valid. Each other mode needs every field its source uses to be
         ' non-empty.
         Select Case cmd.Mode
-            Case 0
+            Case clsImport.ImportMode.UploadFile
                 '何もしない、current Commandを返す
                 cmd.IsValidConfigure = False
-            Case 1
+            Case clsImport.ImportMode.ServerFile
                 cmd.IsValidConfigure = Not (cmd.ServerFilePath Is Nothing OrElse cmd.ServerFilePath = "")
-            Case 2
+            Case clsImport.ImportMode.SameProjectIcon
                 cmd.IsValidConfigure = Not (cmd.IconName Is Nothing OrElse cmd.IconName = "" OrElse _
                                             cmd.VarName Is Nothing OrElse cmd.VarName = "")
-            Case 3
+            Case clsImport.ImportMode.OtherProjectIcon
                 cmd.IsValidConfigure = Not (cmd.ProjectPath Is Nothing OrElse cmd.ProjectPath = "" OrElse _
                                             cmd.IconName Is Nothing OrElse cmd.IconName = "" OrElse _
                                             cmd.VarName Is Nothing OrElse cmd.VarName = "")
@@ -311,8 +300,7 @@ Public Class frmImport
         ' Cancel is enabled again only by SetMement, which also sets the tree path that cancel
         ' needs.
         btnCancel.Enabled = False
-        res = cmd
-        Return res
+        Return cmd
 
     End Function
     Public Sub SetMement(ByVal mement As clsMement) Implements IOriginator.SetMement
@@ -325,16 +313,16 @@ Public Class frmImport
         Me.TreeName = cmd.TreeName
         Me.TreeKey = cmd.TreeKey
         Select Case cmd.Mode
-            Case 0
+            Case clsImport.ImportMode.UploadFile
                 radioUpload.Checked = True
-            Case 1
+            Case clsImport.ImportMode.ServerFile
                 radioFileOnServer.Checked = True
-            Case 2
+            Case clsImport.ImportMode.SameProjectIcon
                 ' The outer radio is set before the inner one, so the handler flags end in
                 ' other-icon mode with the right project.
                 radioAnotherIcon.Checked = True
                 radioThisPrj.Checked = True
-            Case 3
+            Case clsImport.ImportMode.OtherProjectIcon
                 radioAnotherIcon.Checked = True
                 radioAnotherPrj.Checked = True
 
@@ -350,7 +338,7 @@ Public Class frmImport
             Dim targetNode As clsVdmNodeIfo
             Dim keyname As String
             Dim keyname2 As String
-            Dim flgInstataneMatch As Boolean = False
+            Dim flgMatched As Boolean = False
             For Each keyname In mOtherPrjNodes.Keys
                 targetNode = mOtherPrjNodes.GetNodeByKey(CInt(keyname))
                 If targetNode.AliasName = cmd.IconName Then
@@ -360,7 +348,7 @@ Public Class frmImport
 
                     If targetNode.ChildVars.Contains(cmd.VarName) Then
                         modUtilForForm.SetSelectedValue(cmbVarName, cmd.VarName, True)
-                        flgInstataneMatch = True
+                        flgMatched = True
 
                     End If
 
@@ -371,7 +359,7 @@ Public Class frmImport
 
             ' If no icon matches by alias name with the saved variable, matching falls back to the
             ' icon signature. In both loops, the last match found wins.
-            If flgInstataneMatch = False Then
+            If flgMatched = False Then
                 For Each keyname2 In mOtherPrjNodes.Keys
                     targetNode = mOtherPrjNodes.GetNodeByKey(CInt(keyname2))
                     If targetNode.Signature = cmd.IconSignature Then
@@ -379,7 +367,7 @@ Public Class frmImport
 
                         If targetNode.ChildVars.Contains(cmd.VarName) Then
                             modUtilForForm.SetSelectedValue(cmbVarName, cmd.VarName, True)
-                            flgInstataneMatch = True
+                            flgMatched = True
 
                         End If
 

@@ -157,7 +157,7 @@ Public Class frmMenu
         currentRow = mSelectedRow
         ' Row 0 is the header and -1 means nothing is selected; both are skipped.
         If (currentRow > 0) Then
-            label_id = mPanel.GetControlFromPosition(NAME_LABEL_INDEX + 1, currentRow)
+            label_id = mPanel.GetControlFromPosition(ID_LABEL_INDEX, currentRow)
             label = mPanel.GetControlFromPosition(NAME_LABEL_INDEX, currentRow)
             label.BackColor = Color.White
             label.ForeColor = Color.Black
@@ -165,7 +165,7 @@ Public Class frmMenu
         pos = tbl.GetPositionFromControl(sender)
         mSelectedRow = pos.Row
 
-        label_id = mPanel.GetControlFromPosition(NAME_LABEL_INDEX + 1, pos.Row)
+        label_id = mPanel.GetControlFromPosition(ID_LABEL_INDEX, pos.Row)
         label = mPanel.GetControlFromPosition(NAME_LABEL_INDEX, pos.Row)
         label.BackColor = Color.MidnightBlue
         label.ForeColor = Color.White
@@ -320,7 +320,7 @@ Public Class frmMenu
         ' "RESULT" is at index 2, so column is 1 and cmd 1..5 maps to columns 2..6
         ' (RESULT..CACHE). For example, cmd 4 lands in column 5, PARAM.
         Dim column As Integer = COLUMNS2.IndexOf("RESULT") - 1
-        Dim row As Integer = mPanel.FindRowByLabelText(1, key)
+        Dim row As Integer = mPanel.FindRowByLabelText(ID_LABEL_INDEX, key)
         If (row > 0) Then
             Dim btmCell As clsCheckImage
             btmCell = mPanel.GetControlFromPosition(cmd + column, row)
@@ -433,12 +433,12 @@ Public Class frmMenu
 
     Private Sub openChildForm(ByVal iconName As String, ByVal iconKey As String)
         ' For example, TreeName "A\B" and icon "X" give "A\B\X".
-        Dim key As String = TreeName + "\" + iconName
-        Dim name As String = TreeKey + "\" + iconKey
+        Dim name As String = TreeName + "\" + iconName
+        Dim key As String = TreeKey + "\" + iconKey
         ' Nothing is sent until a row whose alias is in mAliasNameToIcon has been selected, since
         ' both values start empty.
         If iconName.Length > 0 AndAlso iconKey.Length > 0 Then
-            observable.Notify(NotifyCmd.OPEN_ICON_FORM, key, name, TreeKey)
+            observable.Notify(NotifyCmd.OPEN_ICON_FORM, name, key, TreeKey)
         End If
     End Sub
 
@@ -564,15 +564,13 @@ Public Class frmMenu
     End Property
 
     Public Function GetMement(Optional ByVal mement As clsMement = Nothing) As clsMement Implements IOriginator.GetMement
-        Dim result As clsMement
         ' The cast throws if the memento is not a clsMenuProxy. No form state is written into the
         ' returned proxy.
         Dim proxy As clsMenuProxy = CType(mement, clsMenuProxy)
         If proxy Is Nothing Then
             proxy = New clsMenuProxy
         End If
-        result = proxy
-        Return result
+        Return proxy
     End Function
 
     Public Sub SetMement(ByVal mement As clsMement) Implements IOriginator.SetMement
@@ -606,35 +604,35 @@ Public Class frmMenu
                     ' here clears a mark.
                     For Each pprox In icon.ResultList.ContentTable.Values
                         If pprox.IsConfigured Then
-                            SetRowCheck(icon.AliasName, 1, True)
+                            SetRowCheck(icon.AliasName, CmdType.RESULT, True)
                         End If
                     Next
 
                     Dim port As clsImport
                     For Each port In icon.ImportList.ContentTable.Values
                         If port.IsConfigured Then
-                            SetRowCheck(icon.AliasName, 2, True)
+                            SetRowCheck(icon.AliasName, CmdType.IMPORT, True)
                         End If
                     Next
 
                     Dim xport As clsExport
                     For Each xport In icon.ExportList.ContentTable.Values
                         If xport.IsConfigured Then
-                            SetRowCheck(icon.AliasName, 3, True)
+                            SetRowCheck(icon.AliasName, CmdType.EXPORT, True)
                         End If
                     Next
 
                     Dim param As clsParam
                     For Each param In icon.ParamList.ContentTable.Values
                         If param.IsConfigured Then
-                            SetRowCheck(icon.AliasName, 4, True)
+                            SetRowCheck(icon.AliasName, CmdType.PARAM, True)
                         End If
                     Next
 
                     Dim cache As clsCache
                     For Each cache In icon.CacheList.ContentTable.Values
                         If cache.IsConfigured Then
-                            SetRowCheck(icon.AliasName, 5, True)
+                            SetRowCheck(icon.AliasName, CmdType.CACHE, True)
                         End If
                     Next
                 End If

@@ -148,9 +148,7 @@ Public Class frmMenuGroup
         Dim rowPosition As Integer
         ' A name that is already listed is ignored silently, and its row and key stay as they
         ' were.
-        If Me.mMenuNameToKey.Contains(label) = True Then
-
-        Else
+        If Not Me.mMenuNameToKey.Contains(label) Then
             mMenuNameToKey.Add(label, key)
 
             ' The last row is always the empty slot for the next menu. With the header plus two
@@ -284,7 +282,7 @@ Public Class frmMenuGroup
         '前回の行の背景色を再設定
         If Me.mSelectedRow > -1 Then
             ' Can be Nothing when the previously selected row has since been removed.
-            label = CType(panel.GetControlFromPosition(0, mSelectedRow), Label)
+            label = CType(panel.GetControlFromPosition(LABEL_INDEX, mSelectedRow), Label)
             If label IsNot Nothing Then
                 label.BackColor = Color.White
                 label.ForeColor = Color.Black
@@ -318,21 +316,19 @@ Public Class frmMenuGroup
         Dim key As String
         Dim ret As Object = Nothing
 
-        If IsActive = False Then
-
-        Else
+        If IsActive Then
             ' Notify mode stays off while the incoming command is applied.
             Me.observable.isNotifyMode = False
             ' cmdCode is a string, and Select Case compares it with numeric codes, so args(0) must
             ' convert to a number.
             cmdCode = CStr(args(0))
             Select Case cmdCode
-                Case 101
+                Case NotifyCmd.ADD_MENU_GROUP
                     name = CStr(args(1))
                     key = CStr(args(2))
                     AddMenuGroup(name, key)
 
-                Case 1
+                Case NotifyCmd.OPEN_MENU_GROUP_FORM
                     Dim pos As Integer
                     name = CStr(args(1))
                     key = CStr(args(2))
@@ -371,7 +367,6 @@ Public Class frmMenuGroup
         Dim name As String = CStr(cmb.Items.Item(cmb.SelectedIndex))
         Dim key As String = CStr(mMenuGroupKeys.Item(cmb.SelectedIndex))
 
-        Dim observable As clsObservable = Me.observable
         observable.Notify(NotifyCmd.OPEN_MENU_GROUP_FORM, name, key, TreeKey)
 
 
@@ -433,11 +428,9 @@ Public Class frmMenuGroup
     End Sub
     Property TreeKey() As String Implements IForm.TreeKey
         Get
-            Dim key As String
             ' Keys are kept as split segments and joined back with "\", so "a\b" is stored as
             ' {"a", "b"} and read back as "a\b".
-            key = Join(mLastKeys, "\")
-            Return key
+            Return Join(mLastKeys, "\")
 
 
         End Get
@@ -448,9 +441,7 @@ Public Class frmMenuGroup
     End Property
     Property TreeName() As String Implements IForm.TreeName
         Get
-            Dim names As String
-            names = Join(mLastNames, "\")
-            Return names
+            Return Join(mLastNames, "\")
         End Get
         Set(ByVal Value As String)
             mLastNames = Split(Value, "\")
@@ -500,8 +491,6 @@ Public Class frmMenuGroup
         For Each sigMenuProxy In menugrpProxy.MenuList
             If Me.mMenuNameToKey.ContainsKey(sigMenuProxy.Name) = False Then
                 removeMenuList.Add(sigMenuProxy)
-            Else
-
             End If
         Next
         For Each sigMenuProxy In removeMenuList
@@ -553,29 +542,29 @@ Public Class frmMenuGroup
                 For Each iconProxy In menuProxy.IconList
                     For Each resultProxy In iconProxy.ResultList.ContentTable.Values
                         If resultProxy.IsConfigured = True Then
-                            Me.SetRowCheck(menuProxy.Name, 1, True)
+                            Me.SetRowCheck(menuProxy.Name, CmdType.RESULT, True)
                         End If
                     Next
                     For Each importProxy In iconProxy.ImportList.ContentTable.Values
                         If importProxy.IsConfigured = True Then
-                            Me.SetRowCheck(menuProxy.Name, 2, True)
+                            Me.SetRowCheck(menuProxy.Name, CmdType.IMPORT, True)
                         End If
                     Next
                     For Each exportProxy In iconProxy.ExportList.ContentTable.Values
                         If exportProxy.IsConfigured = True Then
-                            Me.SetRowCheck(menuProxy.Name, 3, True)
+                            Me.SetRowCheck(menuProxy.Name, CmdType.EXPORT, True)
                         End If
                     Next
                     For Each paramProxy In iconProxy.ParamList.ContentTable.Values
                         If paramProxy.IsConfigured = True Then
-                            Me.SetRowCheck(menuProxy.Name, 4, True)
+                            Me.SetRowCheck(menuProxy.Name, CmdType.PARAM, True)
                         End If
                     Next
 
 
                     For Each cacheProxy In iconProxy.CacheList.ContentTable.Values
                         If cacheProxy.IsConfigured = True Then
-                            Me.SetRowCheck(menuProxy.Name, 5, True)
+                            Me.SetRowCheck(menuProxy.Name, CmdType.CACHE, True)
                         End If
                     Next
                 Next
